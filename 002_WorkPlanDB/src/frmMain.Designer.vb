@@ -130,7 +130,7 @@ Partial Class frmMain
         DockPaneStripToolWindowGradient1.InactiveTabGradient = TabGradient7
         DockPaneStripSkin1.ToolWindowGradient = DockPaneStripToolWindowGradient1
         DockPanelSkin1.DockPaneStripSkin = DockPaneStripSkin1
-        Me.DockPanel1.Skin = DockPanelSkin1
+        Me.DockPanel1.Theme = New DockTheme.PlainTheme()
         Me.DockPanel1.TabIndex = 1
         '
         'StatusStrip1
