@@ -121,7 +121,7 @@ Public Class exPropertyEdit
                 If Attr.exIsBrowsable = False Then
                     Continue For
                 End If
-                Dim strEditorType As String = Attr.ITEM_EDITOR(clsAttrPropEditor.EDITOR_TYPE.PROPERTY_GRID)
+                Dim strEditorType As String = Attr.exEditorTypeName(clsAttrPropEditor.EDITOR_TYPE.PROPERTY_GRID)
                 ' Read-only properties and properties with no grid editor type get no controls.
                 ' They are only painted, and their exEditor stays Nothing, which every other
                 ' method uses to mean "not editable".

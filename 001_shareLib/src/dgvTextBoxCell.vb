@@ -1,0 +1,7 @@
+Imports System
+Imports System.Windows.Forms
+
+Public Class dgvTextBoxCell
+    Inherits DataGridViewTextBoxCell
+
+End Class
