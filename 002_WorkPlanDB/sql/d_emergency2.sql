@@ -1,0 +1,1 @@
+SELECT emergency_date, emergency_id FROM d_emergency WHERE hospital_id = '@hospital_id' AND sector_id = '@sector_id' AND emergency_date BETWEEN '@date_from' AND '@date_to' ORDER BY emergency_date, emergency_id

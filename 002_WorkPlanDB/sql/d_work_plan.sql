@@ -1,0 +1,1 @@
+SELECT plan_date, day_of_week, am_pm, position_id, position_num, staf_name, memo FROM d_work_plan WHERE hospital_id = '@hospital_id' AND sector_id = '@sector_id' AND plan_date BETWEEN '@date_from' AND '@date_to' ORDER BY plan_date, am_pm, position_id, position_num

@@ -1,0 +1,1 @@
+SELECT * FROM m_staf WHERE hospital_id = '@hospital_id' AND sector_id = '@sector_id' ORDER BY order_num

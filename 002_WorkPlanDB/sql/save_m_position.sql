@@ -1,0 +1,4 @@
+-- [0],[1] はそのまま1回、[2] は行ごとに繰り返す (フラグは True/False のまま)
+SET SQL_SAFE_UPDATES = 0;
+DELETE FROM m_position WHERE hospital_id = '@hospital_id' AND sector_id = '@sector_id';
+INSERT INTO m_position (hospital_id, sector_id, position_id, long_name, short_name, column_num, category_id, pm_auto, holiday_error, weekday_error, staf_calc_target, holiday_work, substitute_holiday, night_shift, in_night_shift, out_night_shift, night_shift_holiday, stand_by, enabled, back_color, order_num) VALUES ('@hospital_id', '@sector_id', '@position_id', '@long_name', '@short_name', @column_num, '@category_id', @pm_auto, @holiday_error, @weekday_error, @staf_calc_target, @holiday_work, @substitute_holiday, @night_shift, @in_night_shift, @out_night_shift, @night_shift_holiday, @stand_by, @enabled, '@back_color', @order_num)

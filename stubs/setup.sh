@@ -1,0 +1,32 @@
+#!/bin/bash
+# Sets up this machine's stand-ins for WorkPlan's servers (run as root; safe to run again):
+# host names → 127.0.0.1, MariaDB (for MySQL) with the schema, PHP's built-in web server on
+# 127.0.0.1:80 with stubs/server/get_file.php, its folder $WPUSER_HOME (for /home/wpuser),
+# sshd on 127.0.0.1:22 with user wpuser, and the ODBC driver entry the backup run names.
+set -e
+ROOT=$(cd "$(dirname "$0")/.." && pwd)
+export WPUSER_HOME=${WPUSER_HOME:-/var/tmp/wpuser-home}
+listening() { (exec 3<>/dev/tcp/127.0.0.1/$1) 2>/dev/null; }
+
+grep -q workplan-host /etc/hosts || echo "127.0.0.1 www.workplan-host.example www.workplan.example \
+www.workplan-info.example ssh.workplan-host.example mysql.workplan-host.example sftp.workplan.example \
+db.workplan.example" >> /etc/hosts
+
+mysqladmin ping >/dev/null 2>&1 || service mariadb start >/dev/null
+mysql < "$ROOT/002_WorkPlanDB/db/schema.sql"
+
+mkdir -p "$WPUSER_HOME"/www/workplan/{bin,template,DownLoader} "$WPUSER_HOME/private/sql"
+cp "$ROOT"/002_WorkPlanDB/sql/*.sql "$WPUSER_HOME/private/sql/"
+[ -f "$WPUSER_HOME/www/workplan/info.html" ] || echo '<html><body>お知らせ</body></html>' > "$WPUSER_HOME/www/workplan/info.html"
+listening 80 || (setsid php -S 127.0.0.1:80 -t "$WPUSER_HOME/www" "$ROOT/stubs/server/get_file.php" \
+    >/var/tmp/php-server.log 2>&1 < /dev/null &)
+
+id wpuser >/dev/null 2>&1 || useradd -m wpuser
+echo 'wpuser:<SSH_PASSWORD>' | chpasswd
+ssh-keygen -A >/dev/null
+mkdir -p /run/sshd
+listening 22 || /usr/sbin/sshd -o ListenAddress=127.0.0.1 -o PasswordAuthentication=yes
+
+grep -q 'MySQL ODBC 8.0 ANSI Driver' /etc/odbcinst.ini 2>/dev/null || printf '[MySQL ODBC 8.0 ANSI Driver]\nDriver=%s\n' \
+    "$(dpkg -L odbc-mariadb | grep 'libmaodbc.so$')" >> /etc/odbcinst.ini
+for i in 1 2 3 4 5 6 7 8 9 10; do listening 80 && break; sleep 0.5; done
