@@ -244,7 +244,7 @@ Public Class clsCommon
     ''' <param name="colFore"></param>
     ''' <param name="colBack"></param>
     ''' <remarks></remarks>
-    Public Shared Sub fnShowMsgOnStatusBar(ByVal ctrl As ToolStripStatusLabel, ByVal strMsg As String, ByVal colFore As Color, ByVal colBack As Color, Optional ByVal msec As Integer = 0, Optional ByVal bClear As Boolean = True)
+    Public Shared Sub fnShowMsgOnStatusBar(ByVal ctrl As ToolStripStatusLabel, ByVal strMsg As String, Optional ByVal colFore As Color = Nothing, Optional ByVal colBack As Color = Nothing, Optional ByVal msec As Integer = 0, Optional ByVal bClear As Boolean = True)
         Dim colOldFore As Color = ctrl.ForeColor
         Dim colOldBack As Color = ctrl.BackColor
         Dim strOldMsg As String = ctrl.Text
@@ -599,7 +599,7 @@ Public Class clsCommon
         End Try
     End Sub
 
-    Public Shared Sub fnCleanupTables(ByVal strTables As String())
+    Public Shared Sub fnCleanupTables(ByVal ParamArray strTables As String())
         Try
             Dim db = clsInterface.DBObject
             For Each strItem As String In strTables
@@ -675,7 +675,7 @@ Public Class clsCommon
             dlgProgress.ProgressBar1.Maximum = SqlStrings.Length
             dlgProgress.Show()
             Dim nDone As Integer = 0
-            For Each SQL In SqlStrings
+            For Each SQL As String In SqlStrings
                 nDone += 1      '実施済み行数
                 Call fnSetProgressBarValue(dlgProgress.ProgressBar1, nDone)
                 dlgProgress.Label1.Text = String.Format("{0}/{1}件を処理中...", dlgProgress.ProgressBar1.Value, SqlStrings.Length)

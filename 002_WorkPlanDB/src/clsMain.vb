@@ -53,7 +53,7 @@ Public Class clsMain
             Call clsCommon.fnCopyDownLoader()
 
             '自動更新の確認（バージョンの比較）
-            Dim new_version() As String = Split(clsCommon.fnReadTextFileFromServer(clsCommon.BIN_DIR + "version.txt"), vbTab)
+            Dim new_version() As String = Split(clsCommon.fnReadTextFileFromServer("/home/wpuser/www/workplan/bin/version.txt"), vbTab)
 
             'バージョンの更新がある場合にサーバ上の最新プログラムファイルをダウンロード、インストールをdownloaderにまかせる。
             Dim app_version() As String = clsCommon.fnReadVersion()

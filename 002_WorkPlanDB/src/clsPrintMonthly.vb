@@ -28,7 +28,7 @@ Public Class clsPrintMonthly
     ''' </summary>
     ''' <param name="ht"></param>
     Public Function fnPrint(ht As Hashtable) As String
-        Dim strRootParent As String
+        Dim strRootParent As Form
         strRootParent = fnGetRootParent()
         '---------------------------------------------------------------
         ' メッセージ表示

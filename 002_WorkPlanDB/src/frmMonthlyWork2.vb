@@ -366,7 +366,7 @@ Public Class frmMonthlyWork2
                 Else '月日及び曜日を表示
                     Dim col As DataGridViewColumn = dgv.Columns(e.ColumnIndex)
                     Dim dt As DateTime = DateTime.Parse(col.Name)
-                    Dim clr As Color = clsCommon.fnGetDayOfWeekColor(dt)
+                    Dim clr As Color = clsCommon.fnGetDayOfWeekColor(dt, Color.Black)
                     Dim rc As Rectangle = e.CellBounds
                     If Now.Date = dt Then
                         e.Graphics.FillRectangle(Brushes.PaleGreen, rc)

@@ -41,7 +41,7 @@ Public Class frmWorkCounter
         Try
             Dim objDB = clsInterface.DBObject   '派生クラスを返す
             ' Drops the plan_count table built by fnUpdate.
-            fnCleanupTables(arTableNames:={"plan_count"})   'UPDATE用に使用したテーブル
+            fnCleanupTables({"plan_count"})   'UPDATE用に使用したテーブル
             fnClearUndoRedoTable()  'UndoRedoテーブルをクリア
         Catch ex As Exception
             shareLib.clsException.fnException(Application.ProductName, MyClass.GetType().Name & "." & System.Reflection.MethodInfo.GetCurrentMethod().Name, True, "")

@@ -1,0 +1,5 @@
+''' <summary>
+''' 起動中に表示するダイアログ（モードレス）
+''' </summary>
+Public Class dlgStart
+End Class
