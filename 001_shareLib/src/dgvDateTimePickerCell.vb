@@ -7,9 +7,9 @@ Public Class dgvDateTimePickerCell
         MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
         If rowIndex <> -1 Then
             Dim dgvEditingDaterimePicker As dgvDateTimePickerEditingControl = _
-                DirectCast(DataGridView.EditingControl, dgvDateTimePickerEditingControl)
+                TryCast(DataGridView.EditingControl, dgvDateTimePickerEditingControl)
             '値
-            If Not IsDBNull(DataGridView.Item(ColumnIndex, rowIndex).Value) Then
+            If dgvEditingDaterimePicker IsNot Nothing AndAlso Not IsDBNull(DataGridView.Item(ColumnIndex, rowIndex).Value) Then
                 dgvEditingDaterimePicker.Text = CStr(DataGridView.Item(ColumnIndex, rowIndex).Value)
             End If
         End If
