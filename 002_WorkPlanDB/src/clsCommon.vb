@@ -764,7 +764,7 @@ Public Class clsCommon
 
             Dim strBackupFolder As String = String.Format("C:\ExampleCorp\Development\Customer\勤務管理\MySQLBackup\{0}", DateAndTime.Now().ToString("yyyyMMdd"))
             If Not System.IO.Directory.Exists(strBackupFolder) Then
-                Call System.IO.Directory.CreateDirectory(strBackupFolder)
+                Call System.IO.Directory.CreateDirectory(strBackupFolder.Replace("\", "/"))
             End If
 
             For Each table As DataRow In rows
@@ -780,7 +780,7 @@ Public Class clsCommon
                         sb.Append(row(nCol).ToString)
                         sb.Append(vbTab)
                     Next
-                    sb.AppendLine()
+                    sb.Append(vbCrLf)
                 Next
 
                 Dim strFileName As String = String.Format("{0}\{1}.txt", strBackupFolder, table("Tables_in_wpuser_workplan"))

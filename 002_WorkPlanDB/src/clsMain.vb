@@ -65,7 +65,8 @@ Public Class clsMain
                 If app_version(0) <> new_version(0) OrElse app_version(1) <> new_version(1) Then
                     dlg.Close()
                     '最新プログラムのダウンロード、インストール発行
-                    System.Diagnostics.Process.Start(clsCommon.DOWNLOADER_DIR + "WorkPlanDownLoader.exe")
+                    ' Mono finds the started exe's folder (its dlls and .config) only from "/" separators.
+                    System.Diagnostics.Process.Start((clsCommon.DOWNLOADER_DIR + "WorkPlanDownLoader.exe").Replace("\"c, Path.DirectorySeparatorChar))
                     Exit Sub
                 End If
             Else

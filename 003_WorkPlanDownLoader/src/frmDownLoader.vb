@@ -117,7 +117,7 @@ Public Class frmDownLoader
             fnWriteVersion(arrVersion)
             Label1.Text = "業務配置計画を起動します"
             Application.DoEvents()
-            Process.Start(strTriggerPath)
+            Process.Start(strTriggerPath.Replace("\"c, Path.DirectorySeparatorChar))
             Me.Close()
 
         Catch ex As Exception
