@@ -5,6 +5,7 @@
 set -e
 cd "$(dirname "$0")"
 APP=${1:-WorkPlanDB}; shift || true
+export LANG=ja_JP.UTF-8
 export WPUSER_HOME=${WPUSER_HOME:-/var/tmp/wpuser-home}
 ROOT=${WORKPLAN_ROOT:-$PWD/out/app}
 dotnet build WorkPlan.slnx -nologo -v q >/dev/null
