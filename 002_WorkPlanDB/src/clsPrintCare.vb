@@ -242,7 +242,7 @@ Public Class clsPrintCare
             Dim pid As Integer
             pid = CInt(Process.Start(New ProcessStartInfo With {
                .FileName = "Excel.exe",
-               .Arguments = clsCommon.EXCEL_DIR & $"{curr_year}年度　{TITLE}.xlsx"
+               .Arguments = $"""{clsCommon.EXCEL_DIR}{curr_year}年度　{TITLE}.xlsx"""
             }).MainWindowHandle)
             ' Passing -1 as the insert-after argument asks for the window to be placed topmost.
             SetWindowPos(pid, -1, 0, 0, 0, 0, 0)

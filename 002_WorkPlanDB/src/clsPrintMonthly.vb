@@ -429,7 +429,7 @@ Public Class clsPrintMonthly
 
             ' -1 as the insert-after handle is HWND_TOPMOST, placing the Excel window above other
             ' windows.
-            SetWindowPos(CInt(Process.Start(New ProcessStartInfo With {.Arguments = EXCEL_DIR & strBookName, .FileName = "Excel.exe"}).MainWindowHandle) _
+            SetWindowPos(CInt(Process.Start(New ProcessStartInfo With {.Arguments = """" & EXCEL_DIR & strBookName & """", .FileName = "Excel.exe"}).MainWindowHandle) _
                 , -1, 0, 0, 0, 0, 0)
             ' An empty string means success. On failure the exception message is returned instead
             ' of thrown.

@@ -275,7 +275,7 @@ Public Class clsPrintWeekly
             m_excelObj.fnExecute("保存", book)
 
             Dim startInfo As New ProcessStartInfo With {
-                .Arguments = String.Concat(clsCommon.EXCEL_DIR, book),
+                .Arguments = String.Concat("""", clsCommon.EXCEL_DIR, book, """"),
                 .FileName = "Excel.exe"
                 }
             Dim hwnd = Diagnostics.Process.Start(startInfo).MainWindowHandle

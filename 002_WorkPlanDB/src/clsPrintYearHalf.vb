@@ -195,7 +195,7 @@ Public Class clsPrintYearHalf
             m_excelObj.fnExecute(ht("動作"), strFilename)
 
             Dim pi As ProcessStartInfo = New ProcessStartInfo()
-            pi.Arguments = clsCommon.EXCEL_DIR & strFilename
+            pi.Arguments = """" & clsCommon.EXCEL_DIR & strFilename & """"
             pi.FileName = "Excel.exe"
             Dim p As Process = Process.Start(pi)
             ' -1 is HWND_TOPMOST, which keeps the opened workbook above other windows.

@@ -181,12 +181,14 @@ Public Class Range
     Public ReadOnly Property Interior As Interior
     Public ReadOnly Property Borders As Borders
 
-    ' Reads the first cell (Nothing when empty); a write fills every cell.
+    ' Reads the first cell (Nothing when empty); a write fills every cell. Text with a line break
+    ' stays text, as in Excel (ClosedXML would read "12/8" & vbCrLf & "火" as a date).
     Public Property Value As Object
         Get
             Return If(m_rng.FirstCell().IsEmpty(), Nothing, m_rng.FirstCell().Value)
         End Get
         Set(value As Object)
+            If TypeOf value Is String AndAlso value.Contains(vbLf) Then m_rng.SetValue(Of String)(value) : Return
             m_rng.Value = value
         End Set
     End Property
