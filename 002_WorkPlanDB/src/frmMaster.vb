@@ -197,6 +197,9 @@ Public Class frmMaster
 
     Private Sub dgvEditor_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles dgvEditor.CellValueChanged
         Try
+            ' Mono のコンボボックスセルは表示名で確定するため、選択項目の値(ValueMember)に置き換える
+            Dim cboEdit = TryCast(dgvEditor.EditingControl, DataGridViewComboBoxEditingControl)
+            If cboEdit IsNot Nothing AndAlso cboEdit.SelectedValue IsNot Nothing AndAlso Not cboEdit.SelectedValue.Equals(dgvEditor.Rows(e.RowIndex).Cells(e.ColumnIndex).Value) Then dgvEditor.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = cboEdit.SelectedValue : Exit Sub
             Select Case dgvEditor.Columns(dgvEditor.CurrentCell.ColumnIndex).DataPropertyName
                 Case "pm_auto", "holiday_error", "weekday_error", "enabled", "back_color",
                  "fore_color", "staf_calc_target", "care_target", "cb_position_id", "holiday_work",
@@ -243,6 +246,15 @@ Public Class frmMaster
         End Try
     End Sub
 
+    Private Sub dgvEditor_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles dgvEditor.CellFormatting
+        ' Mono のコンボボックスセルは値をそのまま表示するため、値(ValueMember)に対応する名称(DisplayMember)を表示する
+        Dim col = TryCast(dgvEditor.Columns(e.ColumnIndex), DataGridViewComboBoxColumn)
+        If col Is Nothing OrElse col.ValueMember = col.DisplayMember Then Exit Sub
+        For Each item As Object In col.DataSource
+            If Equals(CallByName(item, col.ValueMember, CallType.Get), e.Value) Then e.Value = CallByName(item, col.DisplayMember, CallType.Get) : Exit For
+        Next
+    End Sub
+
     Private Sub dgvEditor_EditingControlShowing(sender As Object, e As DataGridViewEditingControlShowingEventArgs) Handles dgvEditor.EditingControlShowing
         Try
             If TypeOf e.Control Is DataGridViewTextBoxEditingControl Then
@@ -267,6 +279,8 @@ Public Class frmMaster
             End If
             If TypeOf e.Control Is DataGridViewComboBoxEditingControl Then
                 Dim cbo = DirectCast(e.Control, DataGridViewComboBoxEditingControl)
+                ' Mono は編集開始時に現在の値を選択しないため、ここで選択する
+                cbo.SelectedValue = dgvEditor.CurrentCell.Value
                 ' Colour columns are recognised by the ValueMember "name" set in
                 ' dgvEditor_evColumnCreated, so the two must change together.
                 If cbo.ValueMember = "name" Then '色のコンボボックス
@@ -923,10 +937,9 @@ Public Class frmMaster
     Private Sub miCut_Click(sender As Object, e As EventArgs) Handles miCut.Click, tsbCut.Click, tsmiCut.Click
         Try
             If dgvEditor.SelectedCells.Count = 0 Then Exit Sub
-            ' SendKeys sends to whichever control has focus, so these keys act on the grid only
-            ' when it has focus.
-            System.Windows.Forms.SendKeys.Send("^C") 'コピー
-            System.Windows.Forms.SendKeys.Send("{DEL}") 'DEL
+            ' Mono では SendKeys が届かないため、コピーと削除を直接呼ぶ
+            miCopy_Click(sender, e) 'コピー
+            miDelete_Click(sender, e) 'DEL
         Catch ex As Exception
             Call clsException.fnException(Application.ProductName, Me.GetType.Name & "." & MethodInfo.GetCurrentMethod.Name, True, "")
         End Try
@@ -935,7 +948,8 @@ Public Class frmMaster
     Private Sub miCopy_Click(sender As Object, e As EventArgs) Handles miCopy.Click, tsbCopy.Click, tsmiCopy.Click
         Try
             If dgvEditor.SelectedCells.Count = 0 Then Exit Sub
-            System.Windows.Forms.SendKeys.Send("^C") 'コピー
+            ' Mono の DataGridView は Ctrl+C を処理せずチェックボックスも写さないため、選択行の表示値をタブ区切りで写す
+            Clipboard.SetText(String.Join(vbCrLf, From row As DataGridViewRow In dgvEditor.Rows Where row.Selected Select String.Join(vbTab, From cell As DataGridViewCell In row.Cells Select CStr(cell.FormattedValue)))) 'コピー
         Catch ex As Exception
             Call clsException.fnException(Application.ProductName, Me.GetType.Name & "." & MethodInfo.GetCurrentMethod.Name, True, "")
         End Try
