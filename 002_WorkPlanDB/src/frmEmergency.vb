@@ -104,7 +104,7 @@ Public Class frmEmergency
                 strSQL = strSQL.Replace("@date", dtFirstDate.ToString("yyyy/MM/dd"))
                 sbColumns.Append(strSQL)
                 sbColumns.Append(",")
-                sbColumns.AppendLine()
+                sbColumns.Append(vbCrLf)
                 dtFirstDate = dtFirstDate.AddDays(1)
             Loop
             sbColumns.Append(",")
@@ -431,6 +431,8 @@ Public Class frmEmergency
                 Return (Windows.Forms.DialogResult.No)
             End If
 
+            ' 編集中のセルを確定してから比較する（Mono では CurrentCellDirtyStateChanged が起きない）
+            dgvEditor.EndEdit()
             ' Zero means the table matches the copy taken at load or at the last save, so no
             ' prompt is shown.
             If (clsCommon.fnIsModified("d_emergency", "d_emergency_backup", "", Nothing) = 0) Then
