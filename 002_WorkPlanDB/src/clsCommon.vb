@@ -382,6 +382,13 @@ Public Class clsCommon
             sf.Alignment = sa
             sf.LineAlignment = saLine
             sf.FormatFlags = sff
+            'Mono (libgdiplus) は縦書きを矩形の外に描くため、1文字ずつ改行して縦に並べる
+            If (sff And StringFormatFlags.DirectionVertical) <> 0 AndAlso Type.GetType("Mono.Runtime") IsNot Nothing Then
+                strText = String.Join(vbCrLf, (strText & "").ToCharArray())
+                sf.FormatFlags = sff And Not StringFormatFlags.DirectionVertical
+                sf.Alignment = saLine
+                sf.LineAlignment = sa
+            End If
 
             Dim brush As New SolidBrush(colText)
             If bClip Then

@@ -1158,7 +1158,7 @@ Public Class frmMonthlyWork
 
     End Sub
 
-    Private Sub tsmiStaf_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsmiStaf.Click
+    Private Sub tsmiStaf_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsmiStaf.Click, miStaf.Click
         Try
             Dim frmMain As frmMain = TryCast(clsCommon.fnGetRootParent(), frmMain)
             frmMain.m_frmSelect.Show()

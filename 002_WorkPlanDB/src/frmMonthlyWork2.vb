@@ -1052,7 +1052,7 @@ Public Class frmMonthlyWork2
     End Sub
 
     '配置選択ウィンドウ
-    Private Sub tsmiStaf_Click(sender As Object, e As EventArgs) Handles tsmiStaf.Click
+    Private Sub tsmiStaf_Click(sender As Object, e As EventArgs) Handles tsmiStaf.Click, miStaf.Click
         Try
             '配置選択ウィンドウを表示
             Dim frmRoot As frmMain = TryCast(clsCommon.fnGetRootParent(), frmMain)

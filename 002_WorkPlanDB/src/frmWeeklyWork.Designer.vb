@@ -259,6 +259,8 @@ Partial Class frmWeeklyWork
         '
         Me.ToolStripContainer1.TopToolStripPanel.Controls.Add(Me.MenuStrip1)
         Me.ToolStripContainer1.TopToolStripPanel.Controls.Add(Me.ToolStrip1)
+        'Mono の ToolStripPanel は2行分の高さに自動で伸びないため固定する
+        Me.ToolStripContainer1.TopToolStripPanel.AutoSize = False
         '
         'dgvEditor
         '
@@ -311,7 +313,7 @@ Partial Class frmWeeklyWork
         Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
         Me.MenuStrip1.Name = "MenuStrip1"
         Me.MenuStrip1.Size = New System.Drawing.Size(596, 24)
-        Me.MenuStrip1.TabIndex = 1
+        Me.MenuStrip1.TabIndex = 0
         Me.MenuStrip1.Text = "MenuStrip1"
         '
         'miFile
@@ -484,7 +486,7 @@ Partial Class frmWeeklyWork
         Me.ToolStrip1.Name = "ToolStrip1"
         Me.ToolStrip1.Size = New System.Drawing.Size(596, 28)
         Me.ToolStrip1.Stretch = True
-        Me.ToolStrip1.TabIndex = 0
+        Me.ToolStrip1.TabIndex = 1
         '
         'tsbPrevMonth
         '

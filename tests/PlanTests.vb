@@ -1,0 +1,109 @@
+Imports System.Reflection
+Imports WorkPlanDB
+Imports Xunit
+
+'週間勤務計画・月間勤務計画A/B を frmMain の画面メニューと同じ fnSelectMenu で開き、人員/配置選択 (frmSelect) から入力する
+Public Class PlanTests
+    Implements IDisposable
+
+    Private m_frm As frmMain
+
+    '配置 外来(列数2, 重複不可)・病棟(列数1)・年休(平日エラー)、人員2名 (医局) を登録してメイン画面を開く
+    Public Sub New()
+        AppSetup.fnStartAs("t10", "001")
+        clsCommon.fnWriteDB("update m_position set column_num = 0 where hospital_id = 't10' and sector_id = '001';" &
+                            "insert into m_position (hospital_id, sector_id, position_id, long_name, short_name, column_num, category_id, weekday_error, order_num) values " &
+                            "('t10', '001', '001', '外来', 'GA', 2, '001', 0, 1), ('t10', '001', '002', '病棟', 'BY', 1, '001', 0, 2), ('t10', '001', '003', '年休', 'NK', 1, '001', 1, 3);" &
+                            "insert into m_position_duplicate values ('t10', '001', '001', '001', 0);" &
+                            "insert into m_staf (hospital_id, sector_id, staf_id, long_name, short_name, top_text, order_num) values ('t10', '001', '001', 'Sato', 'SA', '医局', 1), ('t10', '001', '002', 'Suzuki', 'SU', '医局', 2)")
+        m_frm = New frmMain
+        m_frm.Show()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        m_frm.fnSelectMenu("")
+        m_frm.Close()
+    End Sub
+
+    '画面の Friend メンバー (dgvEditor, tsbSave など) を取り出す
+    Private Function fnMember(obj As Object, strName As String) As Object
+        Return obj.GetType.GetProperty(strName, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(obj)
+    End Function
+
+    '選択ウィンドウで名前のセルをクリックする
+    Private Sub fnPick(strName As String)
+        Dim dgv As DataGridView = fnMember(m_frm.m_frmSelect, "dgvEditor")
+        Dim cell = dgv.Rows.Cast(Of DataGridViewRow).SelectMany(Function(r) r.Cells.Cast(Of DataGridViewCell)).First(Function(c) c.Value IsNot Nothing AndAlso c.Value.ToString = strName)
+        GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dgv, {New DataGridViewCellEventArgs(cell.ColumnIndex, cell.RowIndex)})
+    End Sub
+
+    '画面で入れて保存し、ホームへ切り替えて戻ったときの d_work_plan の行
+    Private Function fnEnterSaveReload(strMenu As String, frmPlan As Func(Of Form), nRow As Integer, nColumn As Integer, ParamArray strNames As String()) As DataRow
+        m_frm.fnSelectMenu(strMenu)
+        Dim dgv As DataGridView = fnMember(frmPlan(), "dgvEditor")
+        dgv.CurrentCell = dgv.Rows(nRow).Cells(nColumn)
+        For Each strName As String In strNames
+            fnPick(strName)
+        Next
+        CType(fnMember(frmPlan(), "tsbSave"), ToolStripButton).PerformClick()
+        m_frm.fnSelectMenu("ホーム")
+        m_frm.fnSelectMenu(strMenu)
+        Return CType(CType(fnMember(frmPlan(), "dgvEditor"), DataGridView).Rows(nRow).DataBoundItem, DataRowView).Row
+    End Function
+
+    '週間: 選んだ人員は右のセルへ進みながら入り、保存して読み直される
+    <Fact>
+    Public Sub WeeklyPlanPickedIsSavedAndReadBack()
+        Dim row As DataRow = fnEnterSaveReload("週間勤務計画", Function() m_frm.m_frmWeeklyWork, 2, 0, "SA", "SU")
+        Assert.Equal({"SA", "SU", ""}, {row("001_1"), row("001_2"), row("002_1")}.Select(Function(v) v.ToString))
+    End Sub
+
+    '月間A: 選んだ人員は下のセル (同じ日の次の枠) へ進みながら入り、保存して読み直される
+    <Fact>
+    Public Sub MonthlyPlanPickedIsSavedAndReadBack()
+        Dim row As DataRow = fnEnterSaveReload("月間勤務計画A", Function() m_frm.m_frmMonthlyWork, 0, 1, "SA", "SU")
+        Dim dgv As DataGridView = fnMember(m_frm.m_frmMonthlyWork, "dgvEditor")
+        Assert.Equal({"001", "1", "SA", "SU"}, {row("position_id"), row("position_num"), row(dgv.Columns(1).Name), dgv.Rows(1).Cells(1).Value}.Select(Function(v) v.ToString))
+    End Sub
+
+    '月間B: 人員の行に選んだ配置が入り、保存して読み直される
+    <Fact>
+    Public Sub MonthlyPlanBPickedIsSavedAndReadBack()
+        Dim row As DataRow = fnEnterSaveReload("月間勤務計画B", Function() m_frm.m_frmMonthlyWork2, 0, 1, "GA", "BY")
+        Dim dgv As DataGridView = fnMember(m_frm.m_frmMonthlyWork2, "dgvEditor")
+        Assert.Equal({"Sato", "GA", "BY"}, {row("staf_name"), dgv.Rows(0).Cells(1).Value, dgv.Rows(0).Cells(2).Value}.Select(Function(v) v.ToString))
+    End Sub
+
+    '同じ人を重複不可の配置 (外来-外来) に2つ入れるとエラー確認で日付が挙がり、元に戻すと消え、やり直すと戻る
+    <Fact>
+    Public Sub DuplicateIsFoundByErrorCheckAndUndoRedo()
+        m_frm.fnSelectMenu("週間勤務計画")
+        Dim frm As frmWeeklyWork = m_frm.m_frmWeeklyWork
+        Dim dgv As DataGridView = fnMember(frm, "dgvEditor")
+        dgv.CurrentCell = dgv.Rows(2).Cells(0)
+        fnPick("SA")
+        fnPick("SA")
+        CType(fnMember(frm, "tsmiErrorCheck"), ToolStripMenuItem).PerformClick()
+        Assert.StartsWith("エラーがあります。", fnMember(m_frm, "tsslMsg").Text)
+
+        CType(fnMember(frm, "tsbUndo"), ToolStripButton).PerformClick()
+        CType(fnMember(frm, "tsmiErrorCheck"), ToolStripMenuItem).PerformClick()
+        Assert.Equal("エラーはありません。", fnMember(m_frm, "tsslMsg").Text)
+        CType(fnMember(frm, "tsbRedo"), ToolStripButton).PerformClick()
+        Assert.Equal({"SA", "SA"}, {dgv.Rows(2).Cells(0).Value, dgv.Rows(2).Cells(1).Value})
+    End Sub
+
+    '平日エラーの配置に平日に入れるとエラー確認で挙がる
+    <Fact>
+    Public Sub WeekdayErrorIsFoundByErrorCheck()
+        m_frm.fnSelectMenu("週間勤務計画")
+        Dim frm As frmWeeklyWork = m_frm.m_frmWeeklyWork
+        Dim dgv As DataGridView = fnMember(frm, "dgvEditor")
+        Dim nRow As Integer = Enumerable.Range(0, 7).First(Function(i) Date.Parse(CType(dgv.Rows(i * 2).DataBoundItem, DataRowView)("plan_date")).DayOfWeek = DayOfWeek.Wednesday) * 2
+        dgv.CurrentCell = dgv.Rows(nRow).Cells("003_1")
+        fnPick("SU")
+        CType(fnMember(frm, "tsmiErrorCheck"), ToolStripMenuItem).PerformClick()
+        Assert.Equal("エラーがあります。" & Date.Parse(CType(dgv.Rows(nRow).DataBoundItem, DataRowView)("plan_date")).ToString("MM/dd (ddd)"), fnMember(m_frm, "tsslMsg").Text)
+    End Sub
+
+End Class
