@@ -30,7 +30,8 @@ Public Module AppSetup
             strSQL &= "delete from " & strTable & strWhere
         Next
         strSQL &= String.Format("insert into s_hospital values ('{0}', '{1}', '試験病院');", strHospital, strSector)
-        For Each strTable As String In {"m_position (hospital_id, sector_id, position_id)", "m_staf (hospital_id, sector_id, staf_id)", "m_work (hospital_id, sector_id, work_id)"}
+        strSQL &= String.Format("insert into m_position (hospital_id, sector_id, position_id, column_num) values ('{0}', '{1}', '', 0);", strHospital, strSector)
+        For Each strTable As String In {"m_staf (hospital_id, sector_id, staf_id)", "m_work (hospital_id, sector_id, work_id)"}
             strSQL &= String.Format("insert into {0} values ('{1}', '{2}', '');", strTable, strHospital, strSector)
         Next
         clsCommon.fnWriteDB(strSQL.TrimEnd(";"c))

@@ -11,8 +11,7 @@ Public Class PlanTests
     '配置 外来(列数2, 重複不可)・病棟(列数1)・年休(平日エラー)、人員2名 (医局) を登録してメイン画面を開く
     Public Sub New()
         AppSetup.fnStartAs("t10", "001")
-        clsCommon.fnWriteDB("update m_position set column_num = 0 where hospital_id = 't10' and sector_id = '001';" &
-                            "insert into m_position (hospital_id, sector_id, position_id, long_name, short_name, column_num, category_id, weekday_error, order_num) values " &
+        clsCommon.fnWriteDB("insert into m_position (hospital_id, sector_id, position_id, long_name, short_name, column_num, category_id, weekday_error, order_num) values " &
                             "('t10', '001', '001', '外来', 'GA', 2, '001', 0, 1), ('t10', '001', '002', '病棟', 'BY', 1, '001', 0, 2), ('t10', '001', '003', '年休', 'NK', 1, '001', 1, 3);" &
                             "insert into m_position_duplicate values ('t10', '001', '001', '001', 0);" &
                             "insert into m_staf (hospital_id, sector_id, staf_id, long_name, short_name, top_text, order_num) values ('t10', '001', '001', 'Sato', 'SA', '医局', 1), ('t10', '001', '002', 'Suzuki', 'SU', '医局', 2)")

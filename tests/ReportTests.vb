@@ -30,11 +30,11 @@ Public Class ReportTests
         Return sheet.Name & "!" & sheet.Range(strCell).Value
     End Function
 
-    '週間: 2列目の配置(外来診察)の 12/7 午前の行に名前が入り、Excel.exe にそのファイルが渡る
+    '週間: 1列目の配置(外来診察)の 12/7 午前の行に名前が入り、Excel.exe にそのファイルが渡る
     <Fact>
     Public Sub WeeklyHoldsNameOfDayAndPosition()
         Assert.Equal("", New clsPrintWeekly().fnPrint(fnArg("2026/12/07")))
-        Assert.Equal("週間勤務計画表!山田", fnCell("20261207～週間勤務計画表.xlsx", "G11"))
+        Assert.Equal("週間勤務計画表!山田", fnCell("20261207～週間勤務計画表.xlsx", "F11"))
         Assert.Equal(clsCommon.EXCEL_DIR & "20261207～週間勤務計画表.xlsx", File.ReadAllLines(clsCommon.ROOT_DIR & "excel.log").Last)
     End Sub
 
@@ -42,7 +42,7 @@ Public Class ReportTests
     <Fact>
     Public Sub MonthlyHoldsNameOfDayAndPosition()
         Assert.Equal("", New clsPrintMonthly().fnPrint(fnArg("2026/12/01")))
-        Assert.Equal("月間勤務計画表!山田", fnCell("2026年12月　月間勤務計画表.xlsx", "AC13"))
+        Assert.Equal("月間勤務計画表!山田", fnCell("2026年12月　月間勤務計画表.xlsx", "AC11"))
     End Sub
 
     '１ヶ月総括: 人員の行に氏名、12/7 の列にその日の配置の略称

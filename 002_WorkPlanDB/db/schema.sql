@@ -81,6 +81,6 @@ INSERT IGNORE INTO m_category VALUES ('', ''), ('001', '日勤'), ('002', '当�
 
 -- 例の病院・部署 (初回ログイン用) と、コードの '' 条件が前提とする空白の配置・人員・業務
 INSERT IGNORE INTO s_hospital VALUES ('001', '001', 'サンプル病院');
-INSERT IGNORE INTO m_position (hospital_id, sector_id, position_id) VALUES ('001', '001', '');
+INSERT IGNORE INTO m_position (hospital_id, sector_id, position_id, column_num) VALUES ('001', '001', '', 0);
 INSERT IGNORE INTO m_staf (hospital_id, sector_id, staf_id) VALUES ('001', '001', '');
 INSERT IGNORE INTO m_work (hospital_id, sector_id, work_id) VALUES ('001', '001', '');
