@@ -650,6 +650,11 @@ Public Class frmMonthlyWork
 
     End Sub
 
+    Private Sub dgvEditor_CellBeginEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles dgvEditor.CellBeginEdit
+        ' Mono はクリックやキーでも編集を始め、編集欄の古い値が入力を上書きするので止める
+        e.Cancel = True
+    End Sub
+
     Private Sub dgvEditor_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgvEditor.SelectionChanged
 
         Try
@@ -1177,7 +1182,7 @@ Public Class frmMonthlyWork
                 Return
             End If
 
-            SendKeys.Send("^C")
+            Clipboard.SetDataObject(dgvEditor.GetClipboardContent())
 
         Catch ex As Exception
             shareLib.clsException.fnException(Application.ProductName, Me.GetType.Name & "." & System.Reflection.MethodInfo.GetCurrentMethod.Name, True, "")
@@ -1204,9 +1209,9 @@ Public Class frmMonthlyWork
             Dim nColumnIndex As Integer = dgvEditor.SelectedCells.Item(0).ColumnIndex
             Dim nRowIndex As Integer = dgvEditor.SelectedCells.Item(0).RowIndex
 
-            ' LF is dropped and CR splits rows, so both CRLF and CR line ends work. Tab splits
+            ' CRLF, CR and LF (Mono's grid copy) split rows. Tab splits
             ' columns. Cells past the last row or column are skipped.
-            For Each clipboardRow As String In Clipboard.GetText.Replace(vbLf, "").Split(vbCr)
+            For Each clipboardRow As String In Clipboard.GetText.Replace(vbCrLf, vbLf).Replace(vbCr, vbLf).Split(vbLf)
                 '// 行数が足りなくなったらループを抜ける
                 If nRowIndex >= dgvEditor.RowCount Then
                     Exit For
@@ -1287,10 +1292,8 @@ Public Class frmMonthlyWork
                 Return
             End If
 
-            ' The sent Delete key matches the ShortcutKeys of tsmiDelete and miDelete. SendKeys
-            ' delivers keystrokes to the control that has focus.
-            SendKeys.Send("^C")
-            SendKeys.Send("{DEL}")
+            Clipboard.SetDataObject(dgvEditor.GetClipboardContent())
+            tsmiDelete_Click(sender, e)
 
         Catch ex As Exception
             shareLib.clsException.fnException(Application.ProductName, Me.GetType.Name & "." & System.Reflection.MethodInfo.GetCurrentMethod.Name, True, "")

@@ -464,6 +464,11 @@ Public Class frmMonthlyWork2
 
     End Sub
 
+    Private Sub dgvEditor_CellBeginEdit(sender As Object, e As DataGridViewCellCancelEventArgs) Handles dgvEditor.CellBeginEdit
+        ' Mono はクリックやキーでも編集を始め、編集欄の古い値が入力を上書きするので止める
+        e.Cancel = True
+    End Sub
+
     Private Sub dgvEditor_CellStateChanged(sender As Object, e As DataGridViewCellStateChangedEventArgs) Handles dgvEditor.CellStateChanged
         Try
             If e.StateChanged = DataGridViewElementStates.Selected Then
@@ -1066,8 +1071,7 @@ Public Class frmMonthlyWork2
     Private Sub tsmiCopy_Click(sender As Object, e As EventArgs) Handles tsmiCopy.Click, tsbCopy.Click, miCopy.Click
         Try
             If dgvEditor.SelectedCells.Count = 0 Then Exit Sub
-            ' This relies on the grid's own Ctrl+C handling to copy the selected cells.
-            SendKeys.Send("^C")
+            Clipboard.SetDataObject(dgvEditor.GetClipboardContent())
 
         Catch ex As Exception
             clsException.fnException(Application.ProductName, Me.GetType().Name & "." & System.Reflection.MethodInfo.GetCurrentMethod().Name)
@@ -1078,7 +1082,7 @@ Public Class frmMonthlyWork2
     Private Sub tsmiPaste_Click(sender As Object, e As EventArgs) Handles tsmiPaste.Click, tsbPaste.Click, miPaste.Click
 
         Try
-            ' The target is a single cell. The text is split into rows on CR after LF is removed,
+            ' The target is a single cell. The text is split into rows on CRLF, CR or LF,
             ' and into columns on tab. For example, "A\tB\r\nC" pasted at (r,c) fills (r,c),
             ' (r,c+1) and (r+1,c). Rows and columns past the grid's edge are dropped.
             If Not Clipboard.ContainsText() OrElse dgvEditor.SelectedCells.Count = 0 Then Exit Sub
@@ -1089,7 +1093,7 @@ Public Class frmMonthlyWork2
             End If
 
             Dim nRowIndex As Integer = dgvEditor.SelectedCells(0).RowIndex
-            For Each rowData As String In Clipboard.GetText().Replace(vbLf, "").Split(vbCr)
+            For Each rowData As String In Clipboard.GetText().Replace(vbCrLf, vbLf).Replace(vbCr, vbLf).Split(vbLf)
 
                 If nRowIndex >= dgvEditor.RowCount Then Exit For
                 Dim nColIndex As Integer = dgvEditor.SelectedCells(0).ColumnIndex
@@ -1138,10 +1142,8 @@ Public Class frmMonthlyWork2
             If dgvEditor.SelectedCells.Count = 0 Then Exit Sub
 
             'Cut実行
-            SendKeys.Send("^C")
-            ' The {DEL} keystroke goes through the same key handling as pressing Delete, which the
-            ' menus bind to the delete command, so the cut is recorded in the undo buffer there.
-            SendKeys.Send("{DEL}")
+            Clipboard.SetDataObject(dgvEditor.GetClipboardContent())
+            tsmiDelete_Click(sender, e)
 
         Catch ex As Exception
             clsException.fnException(Application.ProductName, Me.GetType().Name & "." & System.Reflection.MethodInfo.GetCurrentMethod().Name)
