@@ -67,6 +67,8 @@ Partial Class frmEmergency
         '
         Me.ToolStripContainer1.TopToolStripPanel.Controls.Add(Me.MenuStrip1)
         Me.ToolStripContainer1.TopToolStripPanel.Controls.Add(Me.ToolStrip1)
+        'Mono の ToolStripPanel は2行分の高さに自動で伸びないため固定する
+        Me.ToolStripContainer1.TopToolStripPanel.AutoSize = False
         '
         'dgvEditor
         '
@@ -120,7 +122,7 @@ Partial Class frmEmergency
         Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
         Me.MenuStrip1.Name = "MenuStrip1"
         Me.MenuStrip1.Size = New System.Drawing.Size(596, 24)
-        Me.MenuStrip1.TabIndex = 1
+        Me.MenuStrip1.TabIndex = 0
         Me.MenuStrip1.Text = "MenuStrip1"
         '
         'miFile
@@ -161,7 +163,7 @@ Partial Class frmEmergency
         Me.ToolStrip1.Name = "ToolStrip1"
         Me.ToolStrip1.Size = New System.Drawing.Size(596, 28)
         Me.ToolStrip1.Stretch = True
-        Me.ToolStrip1.TabIndex = 0
+        Me.ToolStrip1.TabIndex = 1
         '
         'tsbPrevMonth
         '

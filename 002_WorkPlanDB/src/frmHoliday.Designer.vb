@@ -165,6 +165,8 @@ Partial Class frmHoliday
     '
     Me.ToolStripContainer1.TopToolStripPanel.Controls.Add(Me.MenuStrip1)
     Me.ToolStripContainer1.TopToolStripPanel.Controls.Add(Me.ToolStrip1)
+    'Mono の ToolStripPanel は2行分の高さに自動で伸びないため固定する
+    Me.ToolStripContainer1.TopToolStripPanel.AutoSize = False
     '
     'SplitContainer1
     '
@@ -1047,7 +1049,7 @@ Partial Class frmHoliday
     Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
     Me.MenuStrip1.Name = "MenuStrip1"
     Me.MenuStrip1.Size = New System.Drawing.Size(1243, 24)
-    Me.MenuStrip1.TabIndex = 1
+    Me.MenuStrip1.TabIndex = 0
     Me.MenuStrip1.Text = "MenuStrip1"
     '
     'ToolStripMenuItem1
@@ -1075,7 +1077,7 @@ Partial Class frmHoliday
     Me.ToolStrip1.Name = "ToolStrip1"
     Me.ToolStrip1.Size = New System.Drawing.Size(1243, 28)
     Me.ToolStrip1.Stretch = True
-    Me.ToolStrip1.TabIndex = 0
+    Me.ToolStrip1.TabIndex = 1
     '
     'tsbSave
     '

@@ -113,6 +113,8 @@ Partial Class frmMaster
         '
         Me.ToolStripContainer1.TopToolStripPanel.Controls.Add(Me.MenuStrip1)
         Me.ToolStripContainer1.TopToolStripPanel.Controls.Add(Me.tsBar)
+        'Mono の ToolStripPanel は2行分の高さに自動で伸びないため固定する
+        Me.ToolStripContainer1.TopToolStripPanel.AutoSize = False
         '
         'dgvEditor
         '

@@ -60,6 +60,8 @@ Partial Class frmMasterDuplicateCheck
         ' 
         ToolStripContainer1.TopToolStripPanel.Controls.Add(MenuStrip1)
         ToolStripContainer1.TopToolStripPanel.Controls.Add(tsBar)
+        'Mono の ToolStripPanel は2行分の高さに自動で伸びないため固定する
+        ToolStripContainer1.TopToolStripPanel.AutoSize = False
         ' 
         ' dgvEditor
         ' 

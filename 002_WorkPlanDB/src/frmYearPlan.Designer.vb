@@ -176,6 +176,8 @@ Partial Class frmYearPlan
         '
         Me.ToolStripContainer1.TopToolStripPanel.Controls.Add(Me.MenuStrip1)
         Me.ToolStripContainer1.TopToolStripPanel.Controls.Add(Me.ToolStrip1)
+        'Mono の ToolStripPanel は2行分の高さに自動で伸びないため固定する
+        Me.ToolStripContainer1.TopToolStripPanel.AutoSize = False
         '
         'dgvEditor
         '
@@ -230,7 +232,7 @@ Partial Class frmYearPlan
         Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
         Me.MenuStrip1.Name = "MenuStrip1"
         Me.MenuStrip1.Size = New System.Drawing.Size(596, 24)
-        Me.MenuStrip1.TabIndex = 1
+        Me.MenuStrip1.TabIndex = 0
         Me.MenuStrip1.Text = "MenuStrip1"
         '
         'miFile
@@ -342,11 +344,11 @@ Partial Class frmYearPlan
         Me.ToolStrip1.Font = New System.Drawing.Font("メイリオ", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.ToolStrip1.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
         Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsbPrevYear, Me.tsbDate, Me.tsbNextYear, Me.ToolStripSeparator8, Me.tsbSave, Me.ToolStripSeparator1, Me.tsbUndo, Me.tsbRedo, Me.ToolStripSeparator10, Me.tsbCut, Me.tsbCopy, Me.tsbPaste, Me.ToolStripSeparator11, Me.tsbDelete})
-        Me.ToolStrip1.Location = New System.Drawing.Point(0, 24)
+        Me.ToolStrip1.Location = New System.Drawing.Point(0, 0)
         Me.ToolStrip1.Name = "ToolStrip1"
         Me.ToolStrip1.Size = New System.Drawing.Size(596, 28)
         Me.ToolStrip1.Stretch = True
-        Me.ToolStrip1.TabIndex = 0
+        Me.ToolStrip1.TabIndex = 1
         '
         'tsbPrevYear
         '
