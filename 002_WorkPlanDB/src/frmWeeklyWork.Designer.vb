@@ -482,7 +482,7 @@ Partial Class frmWeeklyWork
         Me.ToolStrip1.Font = New System.Drawing.Font("メイリオ", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.ToolStrip1.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
         Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsbPrevMonth, Me.tsbDate, Me.tsbNextMonth, Me.ToolStripSeparator8, Me.tsbSave, Me.ToolStripSeparator1, Me.tsbUndo, Me.tsbRedo, Me.ToolStripSeparator10, Me.tsbCut, Me.tsbCopy, Me.tsbPaste, Me.ToolStripSeparator11, Me.tsbDelete})
-        Me.ToolStrip1.Location = New System.Drawing.Point(0, 24)
+        Me.ToolStrip1.Location = New System.Drawing.Point(0, 0)
         Me.ToolStrip1.Name = "ToolStrip1"
         Me.ToolStrip1.Size = New System.Drawing.Size(596, 28)
         Me.ToolStrip1.Stretch = True
