@@ -105,4 +105,54 @@ Public Class PlanTests
         Assert.Equal("エラーがあります。" & Date.Parse(CType(dgv.Rows(nRow).DataBoundItem, DataRowView)("plan_date")).ToString("MM/dd (ddd)"), fnMember(m_frm, "tsslMsg").Text)
     End Sub
 
+    '週間: Mono がクリックで始める編集は止まり、その上のアスタリスク入力が保存されて読み直される
+    <Fact>
+    Public Sub WeeklyAsteriskIsSavedOverClickEdit()
+        m_frm.fnSelectMenu("週間勤務計画")
+        Dim dgv As DataGridView = fnMember(m_frm.m_frmWeeklyWork, "dgvEditor")
+        dgv.CurrentCell = dgv.Rows(2).Cells(0)
+        fnPick("SA")
+        dgv.CurrentCell = dgv.Rows(2).Cells(0)
+        dgv.BeginEdit(False)
+        CType(fnMember(m_frm.m_frmWeeklyWork, "tsmiAsterisk"), ToolStripMenuItem).PerformClick()
+        dgv.EndEdit()
+        CType(fnMember(m_frm.m_frmWeeklyWork, "tsbSave"), ToolStripButton).PerformClick()
+        m_frm.fnSelectMenu("ホーム")
+        m_frm.fnSelectMenu("週間勤務計画")
+        Assert.Equal("*SA", CType(fnMember(m_frm.m_frmWeeklyWork, "dgvEditor"), DataGridView).Rows(2).Cells(0).Value)
+    End Sub
+
+    '週間: 順序で整列は空き枠を後ろへ寄せる (空白の人員行を人員と見なさない)
+    <Fact>
+    Public Sub WeeklyAlignOrderPutsBlankLast()
+        m_frm.fnSelectMenu("週間勤務計画")
+        Dim dgv As DataGridView = fnMember(m_frm.m_frmWeeklyWork, "dgvEditor")
+        dgv.CurrentCell = dgv.Rows(2).Cells(1)
+        fnPick("SU")
+        dgv.CurrentCell = dgv.Rows(2).Cells(0)
+        CType(fnMember(m_frm.m_frmWeeklyWork, "tsmiAlignOrder"), ToolStripMenuItem).PerformClick()
+        Assert.Equal({"SU", ""}, {dgv.Rows(2).Cells(0).Value, dgv.Rows(2).Cells(1).Value}.Select(Function(v) v.ToString))
+    End Sub
+
+    '月間A: 2枠を切り取って別の日に貼り付けると移る (Mono の複写は LF 区切り)。セルは編集状態に入らない
+    <Fact>
+    Public Sub MonthlyPlanCutIsPastedOnAnotherDay()
+        m_frm.fnSelectMenu("月間勤務計画A")
+        Dim frm As frmMonthlyWork = m_frm.m_frmMonthlyWork
+        Dim dgv As DataGridView = fnMember(frm, "dgvEditor")
+        dgv.CurrentCell = dgv.Rows(0).Cells(1)
+        fnPick("SA")
+        fnPick("SU")
+        dgv.ClearSelection()
+        dgv.Rows(0).Cells(1).Selected = True
+        dgv.Rows(1).Cells(1).Selected = True
+        CType(fnMember(frm, "miCut"), ToolStripMenuItem).PerformClick()
+        dgv.CurrentCell = dgv.Rows(0).Cells(3)
+        Assert.False(dgv.BeginEdit(True))
+        dgv.ClearSelection()
+        dgv.Rows(0).Cells(3).Selected = True
+        CType(fnMember(frm, "miPaste"), ToolStripMenuItem).PerformClick()
+        Assert.Equal({"", "", "SA", "SU"}, {dgv.Rows(0).Cells(1).Value, dgv.Rows(1).Cells(1).Value, dgv.Rows(0).Cells(3).Value, dgv.Rows(1).Cells(3).Value}.Select(Function(v) v.ToString))
+    End Sub
+
 End Class

@@ -611,6 +611,11 @@ Public Class frmWeeklyWork
         End Try
     End Sub
 
+    Private Sub dgvEditor_CellBeginEdit(sender As Object, e As DataGridViewCellCancelEventArgs) Handles dgvEditor.CellBeginEdit
+        ' Mono はクリックやキーでも編集を始め、編集欄の古い値が保存時に入力を上書きするので止める
+        e.Cancel = True
+    End Sub
+
     ''' <summary>
     ''' Draws one data cell. With bCombine, the text is laid out over the height of both rows and
     ''' clipped to this cell, so AM and PM each show their half of one vertical string.
@@ -1261,8 +1266,8 @@ Public Class frmWeeklyWork
         Try
             If dgvEditor.SelectedCells.Count = 0 Then Return
 
-            'コピーが選択された時"Ctrl+C"をキー入力したものとして処理する
-            SendKeys.Send("^C")
+            'コピーが選択された時 選択セルをクリップボードへ (Mono では SendKeys が届かない)
+            Clipboard.SetDataObject(dgvEditor.GetClipboardContent())
 
         Catch ex As Exception
             clsException.fnException(Application.ProductName, Me.GetType.Name & "." & MethodInfo.GetCurrentMethod.Name, True, "")
@@ -1287,10 +1292,10 @@ Public Class frmWeeklyWork
 
             'キーは処理行　値は処理列
             Dim nRowIndex As Integer = dgvEditor.SelectedCells.Item(0).RowIndex
-            ' Line feeds are dropped, lines are split on carriage returns, and cells are split on
+            ' Lines are split on CRLF, CR or LF (Mono's grid copy), and cells are split on
             ' tabs. The block starts at the selected cell; rows and columns past the grid edge are
             ' dropped.
-            Dim strClipboard() As String = Clipboard.GetText.Replace(Chr(10), "").Split(Chr(13))
+            Dim strClipboard() As String = Clipboard.GetText.Replace(vbCrLf, vbLf).Replace(vbCr, vbLf).Split(vbLf)
             For Each row As String In strClipboard
                 If nRowIndex >= dgvEditor.RowCount Then Exit For
 
@@ -1365,9 +1370,9 @@ Public Class frmWeeklyWork
         Try
             If dgvEditor.SelectedCells.Count = 0 Then Return
 
-            ' DEL matches the Delete shortcut set on miDelete and tsmiDelete in the designer.
-            SendKeys.Send("^C")
-            SendKeys.Send("{DEL}")
+            ' Mono では SendKeys が届かないため、コピーと削除を直接呼ぶ
+            tsmiCopy_Click(sender, e)
+            tsmiDelete_Click(sender, e)
 
         Catch ex As Exception
             clsException.fnException(Application.ProductName, Me.GetType.Name & "." & MethodInfo.GetCurrentMethod.Name, True, "")
@@ -1674,7 +1679,7 @@ Public Class frmWeeklyWork
             tbl.Rows.Add(rowNew)
             rowNew.Item("am_pm") = nAMPM
             Dim strShortName = strValue.Replace("(", "").Replace(")", "").Replace("*", "")
-            Dim rowsStaf() As DataRow = sql.exDataSet.Tables("m_staf").Select(String.Format("short_name = '{0}'", strShortName))
+            Dim rowsStaf() As DataRow = sql.exDataSet.Tables("m_staf").Select(String.Format("short_name = '{0}' and staf_id <> ''", strShortName))
             If rowsStaf.Length = 0 Then
                 rowNew.Item("top_text") = ""
                 rowNew.Item("staf_name") = ""
@@ -1769,7 +1774,7 @@ Public Class frmWeeklyWork
             Dim rowNew As DataRow = tbl.NewRow
             tbl.Rows.Add(rowNew)
             Dim strShortName = strValue.Replace("(", "").Replace(")", "").Replace("*", "")
-            Dim rowsStaf() As DataRow = sql.exDataSet.Tables("m_staf").Select(String.Format("short_name = '{0}'", strShortName))
+            Dim rowsStaf() As DataRow = sql.exDataSet.Tables("m_staf").Select(String.Format("short_name = '{0}' and staf_id <> ''", strShortName))
             If rowsStaf.Length = 0 Then
                 rowNew.Item("staf_name") = ""
                 rowNew.Item("order_seq") = 10000
