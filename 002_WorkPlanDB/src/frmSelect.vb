@@ -411,6 +411,11 @@ Public Class frmSelect
     End Sub
 
 
+    Private Sub dgvEditor_CellBeginEdit(sender As Object, e As DataGridViewCellCancelEventArgs) Handles dgvEditor.CellBeginEdit
+        ' Mono はクリックでも編集を始め、一覧の上に編集欄が残るので止める
+        e.Cancel = True
+    End Sub
+
     ''' <summary>
     ''' Clickイベント
     ''' </summary>
