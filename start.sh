@@ -1,7 +1,7 @@
 #!/bin/bash
 # Starts WorkPlanDB (default; any further argument is passed on, e.g. "backup") or WorkPlanDownLoader
-# with the stand-ins of stubs/: builds, starts the services, fills the server folder and lays out
-# <root>/Bin, DownLoader, Template and Excel as clsMain expects.
+# with the stand-ins of stubs/: builds, starts the services and fills the server folder (stubs/setup.sh),
+# and lays out <root>/Bin, DownLoader, Template and Excel as clsMain expects.
 set -e
 cd "$(dirname "$0")"
 APP=${1:-WorkPlanDB}; shift || true
@@ -11,11 +11,7 @@ ROOT=${WORKPLAN_ROOT:-$PWD/out/app}
 dotnet build WorkPlan.slnx -nologo -v q >/dev/null
 bash stubs/setup.sh
 WWW=$WPUSER_HOME/www/workplan
-mkdir -p "$ROOT"/{Bin,DownLoader,Template,Excel} "$WWW"/{bin,DownLoader,template}
-cp -r 002_WorkPlanDB/src/bin/Debug/net48/. "$WWW/bin/"
-cp -r 003_WorkPlanDownLoader/src/bin/Debug/net48/. "$WWW/DownLoader/"
-cp 002_WorkPlanDB/template/excel_template.xlsx "$WWW/template/"
-[ -f "$WWW/bin/version.txt" ] || printf '1.0\t1\n' > "$WWW/bin/version.txt"
+mkdir -p "$ROOT"/{Bin,DownLoader,Template,Excel}
 cp -ru "$WWW/bin/." "$ROOT/Bin/"; cp -ru "$WWW/template/." "$ROOT/Template/"; cp -ru "$WWW/DownLoader/." "$ROOT/DownLoader/"
 if [ -z "$DISPLAY" ]; then
     Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 &

@@ -1,7 +1,8 @@
 #!/bin/bash
 # Sets up this machine's stand-ins for WorkPlan's servers (run as root; safe to run again):
 # host names → 127.0.0.1, MariaDB (for MySQL) with the schema, PHP's built-in web server on
-# 127.0.0.1:80 with stubs/server/get_file.php, its folder $WPUSER_HOME (for /home/wpuser),
+# 127.0.0.1:80 with stubs/server/get_file.php, its folder $WPUSER_HOME (for /home/wpuser) with the
+# SQL texts and the built programs (run after the build),
 # sshd on 127.0.0.1:22 with user wpuser, and the ODBC driver entry the backup run names.
 set -e
 ROOT=$(cd "$(dirname "$0")/.." && pwd)
@@ -17,6 +18,12 @@ mysql < "$ROOT/002_WorkPlanDB/db/schema.sql"
 
 mkdir -p "$WPUSER_HOME"/www/workplan/{bin,template,DownLoader} "$WPUSER_HOME/private/sql"
 cp "$ROOT"/002_WorkPlanDB/sql/*.sql "$WPUSER_HOME/private/sql/"
+# the server's program folders: the built WorkPlanDB (with version.txt), the updater and the template
+WWW=$WPUSER_HOME/www/workplan
+cp -r "$ROOT"/002_WorkPlanDB/src/bin/Debug/net48/. "$WWW/bin/"
+cp -r "$ROOT"/003_WorkPlanDownLoader/src/bin/Debug/net48/. "$WWW/DownLoader/"
+cp "$ROOT"/002_WorkPlanDB/template/excel_template.xlsx "$WWW/template/"
+[ -f "$WWW/bin/version.txt" ] || printf '1.0\t1\n' > "$WWW/bin/version.txt"
 [ -f "$WPUSER_HOME/www/workplan/info.html" ] || echo '<html><body>お知らせ</body></html>' > "$WPUSER_HOME/www/workplan/info.html"
 listening 80 || (setsid php -S 127.0.0.1:80 -t "$WPUSER_HOME/www" "$ROOT/stubs/server/get_file.php" \
     >/var/tmp/php-server.log 2>&1 < /dev/null &)
