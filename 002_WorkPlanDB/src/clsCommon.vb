@@ -384,7 +384,7 @@ Public Class clsCommon
             sf.FormatFlags = sff
             'Mono (libgdiplus) は縦書きを矩形の外に描くため、1文字ずつ改行して縦に並べる
             If (sff And StringFormatFlags.DirectionVertical) <> 0 AndAlso Type.GetType("Mono.Runtime") IsNot Nothing Then
-                strText = String.Join(vbCrLf, (strText & "").ToCharArray())
+                strText = String.Join(Of Char)(vbCrLf, strText & "")
                 sf.FormatFlags = sff And Not StringFormatFlags.DirectionVertical
                 sf.Alignment = saLine
                 sf.LineAlignment = sa

@@ -171,8 +171,7 @@ Public Class frmMasterDuplicateCheck
                     Dim gridCol As DataGridViewColumn = dgv.Columns(e.ColumnIndex)
                     ' Column headers are drawn as vertical text so 24-pixel-wide columns can show
                     ' the long names.
-                    ' Mono (libgdiplus) は DirectionVertical の文字を枠外に描くため、1文字ずつ改行して縦に並べる
-                    fnDrawString(e.Graphics, String.Join(Of Char)(vbLf, gridCol.HeaderText), Color.Black, StringAlignment.Center, StringAlignment.Near, 0, rc, 9, True)  '9pt
+                    fnDrawString(e.Graphics, gridCol.HeaderText, Color.Black, StringAlignment.Near, StringAlignment.Center, StringFormatFlags.DirectionVertical, rc, 9, True)  '9pt
                 End If
                 'ヘッダだけ描画それ以外のセルを描画
             Else
