@@ -1292,7 +1292,7 @@ Public Class frmMonthlyWork
                 Return
             End If
 
-            Clipboard.SetDataObject(dgvEditor.GetClipboardContent())
+            tsmiCopy_Click(sender, e)
             tsmiDelete_Click(sender, e)
 
         Catch ex As Exception

@@ -1142,7 +1142,7 @@ Public Class frmMonthlyWork2
             If dgvEditor.SelectedCells.Count = 0 Then Exit Sub
 
             'Cut実行
-            Clipboard.SetDataObject(dgvEditor.GetClipboardContent())
+            tsmiCopy_Click(sender, e)
             tsmiDelete_Click(sender, e)
 
         Catch ex As Exception
