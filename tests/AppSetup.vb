@@ -36,4 +36,16 @@ Public Module AppSetup
         Next
         clsCommon.fnWriteDB(strSQL.TrimEnd(";"c))
     End Sub
+
+    '画面の Friend メンバー (dgvEditor, tsbSave など) を取り出す
+    Public Function fnMember(obj As Object, strName As String) As Object
+        Return obj.GetType.GetProperty(strName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(obj)
+    End Function
+
+    '選択ウィンドウ (人員選択・業務選択) で値のセルをクリックする
+    Public Sub fnPick(frm As frmMain, strValue As String)
+        Dim dgv As DataGridView = fnMember(frm.m_frmSelect, "dgvEditor")
+        Dim cell = dgv.Rows.Cast(Of DataGridViewRow).SelectMany(Function(r) r.Cells.Cast(Of DataGridViewCell)).First(Function(c) c.Value IsNot Nothing AndAlso c.Value.ToString = strValue)
+        GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dgv, {New DataGridViewCellEventArgs(cell.ColumnIndex, cell.RowIndex)})
+    End Sub
 End Module

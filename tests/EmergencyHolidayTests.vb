@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports WorkPlanDB
 Imports Xunit
 
@@ -19,11 +18,6 @@ Public Class EmergencyHolidayTests
         m_frm.Close()
     End Sub
 
-    '画面のデザイナ項目 (Friend) を取り出す
-    Private Function fnItem(frm As Form, strName As String) As Object
-        Return frm.GetType().GetProperty(strName, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm)
-    End Function
-
     '当月の当番を入れて保存すると、開き直した画面と計画画面の fnGetEmergencyInfo がそれを読む
     <Fact>
     Public Sub DutiesAreSavedReadBackAndSeenByPlanScreens()
@@ -32,7 +26,7 @@ Public Class EmergencyHolidayTests
         m_frm.fnSelectMenu("救急当番")
         ds.Tables("d_emergency").Rows(0)("day03") = True
         ds.Tables("d_emergency").Rows(1)("day10") = True
-        fnItem(m_frm.m_frmEmergency, "tsbSave").PerformClick()
+        fnMember(m_frm.m_frmEmergency, "tsbSave").PerformClick()
 
         m_frm.fnSelectMenu("ホーム")
         m_frm.fnSelectMenu("救急当番")
@@ -51,15 +45,15 @@ Public Class EmergencyHolidayTests
     <Fact>
     Public Sub RuleAndDaysAreSavedAndReadBack()
         m_frm.fnSelectMenu("休日、祝祭日設定")
-        CType(fnItem(m_frm.m_frmHoliday, "tvHoliday"), TreeView).Nodes(0).Nodes("EveryWeek").Nodes("7").Checked = True
+        CType(fnMember(m_frm.m_frmHoliday, "tvHoliday"), TreeView).Nodes(0).Nodes("EveryWeek").Nodes("7").Checked = True
         Dim dr As DataRow = clsInterface.DBObject.exDataSet.Tables("calendar").Select("month = '3' and seq = '3'")(0)
         dr("fixed_3") = True
         Dim dtDay As New Date(Now.Year, 3, CInt(dr("3")))
-        fnItem(m_frm.m_frmHoliday, "tsbSave").PerformClick()
+        fnMember(m_frm.m_frmHoliday, "tsbSave").PerformClick()
 
         m_frm.fnSelectMenu("ホーム")
         m_frm.fnSelectMenu("休日、祝祭日設定")
-        Assert.True(CType(fnItem(m_frm.m_frmHoliday, "tvHoliday"), TreeView).Nodes(0).Nodes("EveryWeek").Nodes("7").Checked)
+        Assert.True(CType(fnMember(m_frm.m_frmHoliday, "tvHoliday"), TreeView).Nodes(0).Nodes("EveryWeek").Nodes("7").Checked)
         Assert.Equal({True, True, False}, {clsCommon.fnIsHoliday(dtDay), clsCommon.fnIsHoliday(dtDay.AddDays(4)), clsCommon.fnIsHoliday(dtDay.AddDays(1))})
         Dim nSundays As Integer = Enumerable.Range(0, 366).Select(Function(n) New Date(Now.Year, 1, 1).AddDays(n)).Count(Function(d) d.Year = Now.Year AndAlso d.DayOfWeek = DayOfWeek.Sunday)
         Assert.Equal(nSundays + 1, clsInterface.DBObject.exDataSet.Tables("d_holiday").Rows.Count)
@@ -69,7 +63,7 @@ Public Class EmergencyHolidayTests
     <Fact>
     Public Sub SecondWeekRuleMarksDaysEightToFourteenOnly()
         m_frm.fnSelectMenu("休日、祝祭日設定")
-        Dim node As TreeNode = CType(fnItem(m_frm.m_frmHoliday, "tvHoliday"), TreeView).Nodes(0).Nodes("2ndWeek").Nodes("6")
+        Dim node As TreeNode = CType(fnMember(m_frm.m_frmHoliday, "tvHoliday"), TreeView).Nodes(0).Nodes("2ndWeek").Nodes("6")
         node.Checked = True
         Dim rows As DataRow() = clsInterface.DBObject.exDataSet.Tables("calendar").Select("month is not null and [6] is not null")
         Assert.Equal(12, rows.Count(Function(r) CBool(r("fixed_6"))))

@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports WorkPlanDB
 Imports Xunit
 
@@ -19,17 +18,12 @@ Public Class MasterTests
         m_frm.Close()
     End Sub
 
-    '画面のデザイナ項目 (Friend) を取り出す
-    Private Function fnItem(frm As Form, strName As String) As Object
-        Return frm.GetType().GetProperty(strName, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm)
-    End Function
-
     <Fact>
     Public Sub SavedRowsReloadWithNumberedIds()
         m_frm.fnSelectMenu("配置マスタ")
-        fnItem(m_frm.m_frmMaster, "tsbAddNew").PerformClick()
-        fnItem(m_frm.m_frmMaster, "tsbAddNew").PerformClick()
-        fnItem(m_frm.m_frmMaster, "tsbSave").PerformClick()
+        fnMember(m_frm.m_frmMaster, "tsbAddNew").PerformClick()
+        fnMember(m_frm.m_frmMaster, "tsbAddNew").PerformClick()
+        fnMember(m_frm.m_frmMaster, "tsbSave").PerformClick()
         m_frm.fnSelectMenu("人員マスタ")
         m_frm.fnSelectMenu("配置マスタ")
         Dim rows As DataRow() = clsInterface.DBObject.exDataSet.Tables("master").Select("position_id <> ''", "order_num")
@@ -40,9 +34,9 @@ Public Class MasterTests
     Public Sub UntickedPairIsStoredAndReadBack()
         clsCommon.fnWriteDB("insert into m_position (hospital_id, sector_id, position_id, long_name, short_name, order_num) values ('t08', '001', '001', 'A', 'A', 1), ('t08', '001', '002', 'B', 'B', 2)")
         m_frm.fnSelectMenu("重複チェックマスタ")
-        Dim dgv As DataGridView = fnItem(m_frm.m_frmMasterDuplicateCheck, "dgvEditor")
+        Dim dgv As DataGridView = fnMember(m_frm.m_frmMasterDuplicateCheck, "dgvEditor")
         dgv.Rows(0).Cells(1).Value = False
-        fnItem(m_frm.m_frmMasterDuplicateCheck, "tsbSave").PerformClick()
+        fnMember(m_frm.m_frmMasterDuplicateCheck, "tsbSave").PerformClick()
         m_frm.fnSelectMenu("配置マスタ")
         m_frm.fnSelectMenu("重複チェックマスタ")
         Dim tbl As DataTable = clsInterface.DBObject.exDataSet.Tables("master")
@@ -67,7 +61,7 @@ Public Class MasterTests
     Public Sub PasteStopsAtLineWithWrongCellCount()
         m_frm.fnSelectMenu("業務マスタ")
         Clipboard.SetText(String.Join(vbTab, {"", "造影", "", "Black", "White", "1", "True"}) & vbCrLf & "a" & vbTab & "b")
-        fnItem(m_frm.m_frmMaster, "tsbAddCopyRow").PerformClick()
+        fnMember(m_frm.m_frmMaster, "tsbAddCopyRow").PerformClick()
         Dim rows As DataRow() = clsInterface.DBObject.exDataSet.Tables("master").Select("work_id = 'new'")
         Assert.Equal({"造影"}, rows.Select(Function(r) CStr(r("work_name"))))
     End Sub
@@ -77,7 +71,7 @@ Public Class MasterTests
     Public Sub IsModifyAsksOnlyAfterAChange()
         m_frm.fnSelectMenu("救急マスタ")
         Assert.Equal(DialogResult.No, m_frm.m_frmMaster.fnIsModify())
-        fnItem(m_frm.m_frmMaster, "tsbAddNew").PerformClick()
+        fnMember(m_frm.m_frmMaster, "tsbAddNew").PerformClick()
         Dim tmr As New Timer With {.Interval = 300, .Enabled = True}
         AddHandler tmr.Tick, Sub()
                                  tmr.Stop()

@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports WorkPlanDB
 Imports Xunit
 
@@ -24,25 +23,13 @@ Public Class PlanTests
         m_frm.Close()
     End Sub
 
-    '画面の Friend メンバー (dgvEditor, tsbSave など) を取り出す
-    Private Function fnMember(obj As Object, strName As String) As Object
-        Return obj.GetType.GetProperty(strName, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(obj)
-    End Function
-
-    '選択ウィンドウで名前のセルをクリックする
-    Private Sub fnPick(strName As String)
-        Dim dgv As DataGridView = fnMember(m_frm.m_frmSelect, "dgvEditor")
-        Dim cell = dgv.Rows.Cast(Of DataGridViewRow).SelectMany(Function(r) r.Cells.Cast(Of DataGridViewCell)).First(Function(c) c.Value IsNot Nothing AndAlso c.Value.ToString = strName)
-        GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dgv, {New DataGridViewCellEventArgs(cell.ColumnIndex, cell.RowIndex)})
-    End Sub
-
     '画面で入れて保存し、ホームへ切り替えて戻ったときの d_work_plan の行
     Private Function fnEnterSaveReload(strMenu As String, frmPlan As Func(Of Form), nRow As Integer, nColumn As Integer, ParamArray strNames As String()) As DataRow
         m_frm.fnSelectMenu(strMenu)
         Dim dgv As DataGridView = fnMember(frmPlan(), "dgvEditor")
         dgv.CurrentCell = dgv.Rows(nRow).Cells(nColumn)
         For Each strName As String In strNames
-            fnPick(strName)
+            fnPick(m_frm, strName)
         Next
         CType(fnMember(frmPlan(), "tsbSave"), ToolStripButton).PerformClick()
         m_frm.fnSelectMenu("ホーム")
@@ -80,8 +67,8 @@ Public Class PlanTests
         Dim frm As frmWeeklyWork = m_frm.m_frmWeeklyWork
         Dim dgv As DataGridView = fnMember(frm, "dgvEditor")
         dgv.CurrentCell = dgv.Rows(2).Cells(0)
-        fnPick("SA")
-        fnPick("SA")
+        fnPick(m_frm, "SA")
+        fnPick(m_frm, "SA")
         CType(fnMember(frm, "tsmiErrorCheck"), ToolStripMenuItem).PerformClick()
         Assert.StartsWith("エラーがあります。", fnMember(m_frm, "tsslMsg").Text)
 
@@ -100,7 +87,7 @@ Public Class PlanTests
         Dim dgv As DataGridView = fnMember(frm, "dgvEditor")
         Dim nRow As Integer = Enumerable.Range(0, 7).First(Function(i) Date.Parse(CType(dgv.Rows(i * 2).DataBoundItem, DataRowView)("plan_date")).DayOfWeek = DayOfWeek.Wednesday) * 2
         dgv.CurrentCell = dgv.Rows(nRow).Cells("003_1")
-        fnPick("SU")
+        fnPick(m_frm, "SU")
         CType(fnMember(frm, "tsmiErrorCheck"), ToolStripMenuItem).PerformClick()
         Assert.Equal("エラーがあります。" & Date.Parse(CType(dgv.Rows(nRow).DataBoundItem, DataRowView)("plan_date")).ToString("MM/dd (ddd)"), fnMember(m_frm, "tsslMsg").Text)
     End Sub
@@ -111,7 +98,7 @@ Public Class PlanTests
         m_frm.fnSelectMenu("週間勤務計画")
         Dim dgv As DataGridView = fnMember(m_frm.m_frmWeeklyWork, "dgvEditor")
         dgv.CurrentCell = dgv.Rows(2).Cells(0)
-        fnPick("SA")
+        fnPick(m_frm, "SA")
         dgv.CurrentCell = dgv.Rows(2).Cells(0)
         dgv.BeginEdit(False)
         CType(fnMember(m_frm.m_frmWeeklyWork, "tsmiAsterisk"), ToolStripMenuItem).PerformClick()
@@ -128,7 +115,7 @@ Public Class PlanTests
         m_frm.fnSelectMenu("週間勤務計画")
         Dim dgv As DataGridView = fnMember(m_frm.m_frmWeeklyWork, "dgvEditor")
         dgv.CurrentCell = dgv.Rows(2).Cells(1)
-        fnPick("SU")
+        fnPick(m_frm, "SU")
         dgv.CurrentCell = dgv.Rows(2).Cells(0)
         CType(fnMember(m_frm.m_frmWeeklyWork, "tsmiAlignOrder"), ToolStripMenuItem).PerformClick()
         Assert.Equal({"SU", ""}, {dgv.Rows(2).Cells(0).Value, dgv.Rows(2).Cells(1).Value}.Select(Function(v) v.ToString))
@@ -141,8 +128,8 @@ Public Class PlanTests
         Dim frm As frmMonthlyWork = m_frm.m_frmMonthlyWork
         Dim dgv As DataGridView = fnMember(frm, "dgvEditor")
         dgv.CurrentCell = dgv.Rows(0).Cells(1)
-        fnPick("SA")
-        fnPick("SU")
+        fnPick(m_frm, "SA")
+        fnPick(m_frm, "SU")
         dgv.ClearSelection()
         dgv.Rows(0).Cells(1).Selected = True
         dgv.Rows(1).Cells(1).Selected = True

@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports WeifenLuo.WinFormsUI.Docking
 Imports WorkPlanDB
 Imports Xunit
@@ -15,18 +14,6 @@ Public Class YearPlanTests
         frm.Show()
         Return frm
     End Function
-
-    '画面の Friend メンバー (dgvEditor, tsbSave) を取り出す
-    Private Function fnMember(obj As Object, strName As String) As Object
-        Return obj.GetType.GetProperty(strName, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(obj)
-    End Function
-
-    '業務選択で業務名のセルをクリックする
-    Private Sub fnPick(frm As frmMain, strWork As String)
-        Dim dgv As DataGridView = fnMember(frm.m_frmSelect, "dgvEditor")
-        Dim cell = dgv.Rows.Cast(Of DataGridViewRow).SelectMany(Function(r) r.Cells.Cast(Of DataGridViewCell)).First(Function(c) c.Value IsNot Nothing AndAlso c.Value.ToString = strWork)
-        GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dgv, {New DataGridViewCellEventArgs(cell.ColumnIndex, cell.RowIndex)})
-    End Sub
 
     '業務選択で入れた計画が保存され、画面を切り替えて戻ると読み直される
     <Fact>
