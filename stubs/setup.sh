@@ -13,8 +13,11 @@ grep -q workplan-host /etc/hosts || echo "127.0.0.1 www.workplan-host.example ww
 www.workplan-info.example ssh.workplan-host.example mysql.workplan-host.example sftp.workplan.example \
 db.workplan.example" >> /etc/hosts
 
+# the ja_JP.UTF-8 locale the program runs with (README): without it Mono's Encoding.Default is ASCII
+locale -a | grep -qi '^ja_JP.utf8$' || { sed -i 's/^# *ja_JP.UTF-8 UTF-8/ja_JP.UTF-8 UTF-8/' /etc/locale.gen; locale-gen >/dev/null; }
+
 mysqladmin ping >/dev/null 2>&1 || service mariadb start >/dev/null
-mysql < "$ROOT/002_WorkPlanDB/db/schema.sql"
+mysql --default-character-set=utf8mb4 < "$ROOT/002_WorkPlanDB/db/schema.sql"
 
 mkdir -p "$WPUSER_HOME"/www/workplan/{bin,template,DownLoader} "$WPUSER_HOME/private/sql"
 cp "$ROOT"/002_WorkPlanDB/sql/*.sql "$WPUSER_HOME/private/sql/"
