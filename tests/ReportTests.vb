@@ -45,6 +45,15 @@ Public Class ReportTests
         Assert.Equal("月間勤務計画表!山田", fnCell("2026年12月　月間勤務計画表.xlsx", "AC11"))
     End Sub
 
+    '月間: 12/7 午前に人員計算対象の配置と対象外の配置(外来診察)が1件ずつ。その日の5行目は対象の数だけ
+    <Fact>
+    Public Sub MonthlyCountsOnlyStafCalcTargetPositions()
+        clsCommon.fnWriteDB("insert into m_position (hospital_id, sector_id, position_id, long_name, short_name, category_id, staf_calc_target, order_num) values ('t12', '001', '004', '病棟', '病棟', '001', 1, 4);" &
+                            "insert into d_work_plan (hospital_id, sector_id, plan_date, day_of_week, am_pm, position_id, position_num, staf_name) values ('t12', '001', '2026-12-07', '月', 1, '004', 1, '鈴木')")
+        Assert.Equal("", New clsPrintMonthly().fnPrint(fnArg("2026/12/01")))
+        Assert.Equal("月間勤務計画表!AM1名", fnCell("2026年12月　月間勤務計画表.xlsx", "AC5"))
+    End Sub
+
     '１ヶ月総括: 人員の行に氏名、12/7 の列にその日の配置の略称
     <Fact>
     Public Sub Monthly2HoldsStafAndPositionOfDay()

@@ -529,7 +529,7 @@ Public Class clsPrintMonthly
             '---------------------------------------------------------------
             For Each datRow As DataRow In drwPosition
 
-                If datRow("calc_target") = 0 Then
+                If datRow("staf_calc_target") = 0 Then
                     Continue For
                 End If
 
@@ -579,7 +579,7 @@ Public Class clsPrintMonthly
 
                     ' This runs after fnPrint has written the per-day AM/PM totals into rows 5 and
                     ' 6. A count above zero replaces that total, and a zero leaves it in place.
-                    ' Only positions with calc_target set add to these counts.
+                    ' Only positions with staf_calc_target set add to these counts.
                     If htCnt(strKey) > 0 Then
                         If pamRoop = 1 Then
                             m_excelObj.exOutputSheet.Range(strRange).Value = $"AM{htCnt(strKey)}名"
