@@ -121,6 +121,28 @@ Public Class PlanTests
         Assert.Equal({"SU", ""}, {dgv.Rows(2).Cells(0).Value, dgv.Rows(2).Cells(1).Value}.Select(Function(v) v.ToString))
     End Sub
 
+    '月間A: 右端まで横に送ったまま翌週へ移っても、列を作り直す間の描画で落ちず、新しい期間を先頭の列から出す
+    <Fact>
+    Public Sub MonthlyNextWeekWhileScrolledRightRedraws()
+        m_frm.fnSelectMenu("月間勤務計画A")
+        Dim dgv As DataGridView = fnMember(m_frm.m_frmMonthlyWork, "dgvEditor")
+        Dim hs As ScrollBar = GetType(DataGridView).GetProperty("HorizontalScrollBar", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(dgv)
+        hs.Value = hs.Maximum - hs.LargeChange + 1
+        GetType(ScrollBar).GetMethod("OnScroll", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(hs, {New ScrollEventArgs(ScrollEventType.ThumbPosition, hs.Value)})
+        Application.DoEvents()
+        Dim errors As New List(Of Exception)
+        Dim handler As Threading.ThreadExceptionEventHandler = Sub(s, e) errors.Add(e.Exception)
+        AddHandler Application.ThreadException, handler
+        Try
+            CType(fnMember(m_frm.m_frmMonthlyWork, "tsbNextWeek"), ToolStripButton).PerformClick()
+            Application.DoEvents()
+        Finally
+            RemoveHandler Application.ThreadException, handler
+        End Try
+        Assert.Empty(errors)
+        Assert.Equal(0, hs.Value)
+    End Sub
+
     '月間A: 2枠を切り取って別の日に貼り付けると移る (Mono の複写は LF 区切り)。セルは編集状態に入らない
     <Fact>
     Public Sub MonthlyPlanCutIsPastedOnAnotherDay()

@@ -37,6 +37,44 @@ Public Class YearPlanTests
         End Try
     End Sub
 
+    '4月の2枠を切り取って5月へ貼り付けると移る (Mono の複写は LF 区切り)
+    <Fact>
+    Public Sub YearPlanCutIsPastedToAnotherMonth()
+        Dim frm As frmMain = fnOpenMain()
+        Try
+            frm.fnSelectMenu("年間配置計画")
+            Dim dgv As DataGridView = fnMember(frm.m_frmYearPlan, "dgvEditor")
+            dgv.CurrentCell = dgv.Rows(0).Cells("c4")
+            fnPick(frm, "Echo")
+            fnPick(frm, "CT")
+            dgv.ClearSelection()
+            dgv.Rows(0).Cells("c4").Selected = True
+            dgv.Rows(1).Cells("c4").Selected = True
+            CType(fnMember(frm.m_frmYearPlan, "miCut"), ToolStripMenuItem).PerformClick()
+            dgv.CurrentCell = dgv.Rows(0).Cells("c5")
+            CType(fnMember(frm.m_frmYearPlan, "miPaste"), ToolStripMenuItem).PerformClick()
+            Assert.Equal({"", "", "Echo", "CT"}, {dgv.Rows(0).Cells("c4").Value, dgv.Rows(1).Cells("c4").Value, dgv.Rows(0).Cells("c5").Value, dgv.Rows(1).Cells("c5").Value}.Select(Function(v) v.ToString))
+        Finally
+            frm.fnSelectMenu("ホーム")
+            frm.Close()
+        End Try
+    End Sub
+
+    '選んだセルをもう一度クリックしても編集欄は開かない (値は業務選択・貼り付け・削除でだけ変わる)
+    <Fact>
+    Public Sub YearPlanCellDoesNotOpenEditBox()
+        Dim frm As frmMain = fnOpenMain()
+        Try
+            frm.fnSelectMenu("年間配置計画")
+            Dim dgv As DataGridView = fnMember(frm.m_frmYearPlan, "dgvEditor")
+            dgv.CurrentCell = dgv.Rows(0).Cells("c4")
+            Assert.False(dgv.BeginEdit(True))
+        Finally
+            frm.fnSelectMenu("ホーム")
+            frm.Close()
+        End Try
+    End Sub
+
     '業務回数は配置ごと・午前午後ごとに、その配置の業務が入った人数を数え、列数を超えると赤くなる
     <Fact>
     Public Sub WorkCounterCountsWorksOfPosition()

@@ -1309,6 +1309,15 @@ Public Class exDataGridView
         End Get
     End Property
 
+    Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
+        ' Mono は列を消しても横スクロール位置を残し、列の無い間の描画で落ちるので、その間は背景だけ描く
+        If Me.ColumnCount = 0 Then
+            e.Graphics.Clear(Me.BackgroundColor)
+            Return
+        End If
+        MyBase.OnPaint(e)
+    End Sub
+
     Protected Overrides Sub OnHandleCreated(ByVal e As System.EventArgs)
         Try
             'カラム情報の取得

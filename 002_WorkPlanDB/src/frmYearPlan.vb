@@ -232,6 +232,11 @@ Public Class frmYearPlan
         End Try
     End Sub
 
+    Private Sub dgvEditor_CellBeginEdit(sender As Object, e As DataGridViewCellCancelEventArgs) Handles dgvEditor.CellBeginEdit
+        ' Mono は EditProgrammatically でもクリックで編集を始めるので止める
+        e.Cancel = True
+    End Sub
+
     ''' <summary>
     ''' Paints every data row and row header itself and sets Handled. Rows come in pairs: even index
     ''' is the AM row and carries the name, odd index is the PM row. d_year_plan must therefore list
@@ -582,9 +587,8 @@ Public Class frmYearPlan
     Private Sub tsmiCopy_Click(sender As Object, e As EventArgs) Handles tsmiCopy.Click, tsbCopy.Click, miCopy.Click
         Try
             If (dgvEditor.SelectedCells.Count = 0) Then Return
-            ' Uses the grid's own Ctrl+C copy. The keys are queued and go to the focused control
-            ' after this handler returns.
-            SendKeys.Send("^C")
+            ' 選択セルをクリップボードへ (Mono では SendKeys が届かない)
+            Clipboard.SetDataObject(dgvEditor.GetClipboardContent())
 
         Catch ex As Exception
             Call clsException.fnException(Application.ProductName, Me.GetType().Name & "." & System.Reflection.MethodBase.GetCurrentMethod.Name, True, "")
@@ -603,9 +607,9 @@ Public Class frmYearPlan
 
             Dim modifies As Hashtable = New Hashtable
             Dim nRowIndex As Integer = dgvEditor.SelectedCells(0).RowIndex
-            ' Clipboard text is split into lines on CR after LF is removed, and into cells on tab.
+            ' CRLF, CR and LF (Mono's grid copy) split lines, and tab splits cells.
             ' Values past the last row or column are dropped.
-            Dim rows() As String = Clipboard.GetText.Replace(vbLf, "").Split(New Char() {vbCr})
+            Dim rows() As String = Clipboard.GetText.Replace(vbCrLf, vbLf).Replace(vbCr, vbLf).Split(vbLf)
 
             For Each row As String In rows
                 If (nRowIndex >= dgvEditor.RowCount) Then Exit For
@@ -653,10 +657,9 @@ Public Class frmYearPlan
     Private Sub tsmiCut_Click(sender As Object, e As EventArgs) Handles tsmiCut.Click, tsbCut.Click, miCut.Click
         Try
             If (dgvEditor.SelectedCells.Count = 0) Then Return
-            ' Copy is queued before Del so the clipboard receives the values before they are
-            ' cleared.
-            SendKeys.Send("^C")
-            SendKeys.Send("{DEL}")
+            ' Mono では SendKeys が届かないため、コピーと削除を直接呼ぶ
+            tsmiCopy_Click(sender, e)
+            tsmiDelete_Click(sender, e)
 
             ' fnUndoRedoBuffer() は tsmiDelete_Click の中で呼ばれるので
             ' ここでは呼び出さない
