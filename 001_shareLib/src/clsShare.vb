@@ -296,7 +296,9 @@ Public Class clsShare
             ' bytes, so a limit of 6 keeps three of them.
             If enc.GetByteCount(strText) > nLimit Then
                 Array.Resize(bytes, nLimit)
-                strText = enc.GetString(bytes)
+                Dim chars(nLimit) As Char
+                Dim nChars As Integer = enc.GetDecoder().GetChars(bytes, 0, bytes.Length, chars, 0, False)
+                strText = New String(chars, 0, nChars)
             End If
 
             Return strText
@@ -458,7 +460,7 @@ Public Class clsShare
 
         Try
 
-            If IsDBNull(value) Then
+            If IsDBNull(value) OrElse value Is Nothing Then
                 Return ""
             Else
                 Return value.ToString
@@ -471,11 +473,11 @@ Public Class clsShare
     End Function
 
     Public Shared Function fnNullToSpace(ByVal value As Object) As String
-        Return IIf(fnIsNull(value), " ", value.ToString)
+        Return If(fnIsNull(value), " ", value.ToString)
     End Function
 
     Public Shared Function fnNullToZeroString(ByVal value As Object) As String
-        Return IIf(fnIsNull(value), "0", value.ToString)
+        Return If(fnIsNull(value), "0", value.ToString)
     End Function
 
     Public Shared Function fnNullToZeroInt(ByVal value As Object) As Int32
