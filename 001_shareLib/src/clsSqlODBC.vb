@@ -44,9 +44,9 @@ Public Class clsSqlODBC
     Public Sub exGetConnectionInfo(ByVal strFileName As String)
         Try
             Dim xSer As New XmlSerializer(GetType(clsConnectionInfo()))
-            Dim fs As New FileStream(strFileName, FileMode.Open)
-            m_connectionInfo = CType(xSer.Deserialize(fs), clsConnectionInfo())
-            fs.Close()
+            Using fs As New FileStream(strFileName, FileMode.Open)
+                m_connectionInfo = CType(xSer.Deserialize(fs), clsConnectionInfo())
+            End Using
         Catch ex As Exception
             clsException.fnException(Application.ProductName, Me.GetType.Name & "." & System.Reflection.MethodBase.GetCurrentMethod().Name)
         End Try
@@ -170,16 +170,19 @@ Public Class clsSqlODBC
 
                 Dim dr As OdbcDataReader = cmd.ExecuteReader()
                 If dr.HasRows = False Then
+                    dr.Close()
                     tran.Rollback()
                     Return False
                 End If
 
                 If dr.Read() = False Then
+                    dr.Close()
                     tran.Rollback()
                     Return False
                 End If
 
                 If dr(0) <> 0 Then
+                    dr.Close()
                     tran.Rollback()
                     Return False
                 End If
@@ -235,16 +238,19 @@ Public Class clsSqlODBC
 
                     Dim dr As OdbcDataReader = cmd.ExecuteReader()
                     If dr.HasRows = False Then
+                        dr.Close()
                         tran.Rollback()
                         Return False
                     End If
 
                     If dr.Read() = False Then
+                        dr.Close()
                         tran.Rollback()
                         Return False
                     End If
 
                     If dr(0) <> 0 Then
+                        dr.Close()
                         tran.Rollback()
                         Return False
                     End If
@@ -354,6 +360,7 @@ Public Class clsSqlODBC
                 oda.Update(ds, tbl.TableName)
                 ds.Tables(tbl.TableName).AcceptChanges()
             Catch ex As Exception
+                clsException.fnException(Application.ProductName, Me.GetType.Name & "." & System.Reflection.MethodBase.GetCurrentMethod().Name)
                 Return False
             End Try
 
@@ -408,11 +415,13 @@ Public Class clsSqlODBC
             oda.SelectCommand = New OdbcCommand(strSQL, m_SqlCon, tran)
             oda.MissingSchemaAction = MissingSchemaAction.AddWithKey
             oda.Fill(tbl.DataSet, tbl.TableName & "TEMP")
+            If tbl.DataSet.Tables.Contains(tbl.TableName & "TEMP") Then tbl.DataSet.Tables.Remove(tbl.TableName & "TEMP")
             Dim ocb As New OdbcCommandBuilder(oda)
             Try
                 oda.Update(tbl.DataSet, tbl.TableName)
                 tbl.AcceptChanges()
             Catch ex As Exception
+                clsException.fnException(Application.ProductName, Me.GetType.Name & "." & System.Reflection.MethodBase.GetCurrentMethod().Name)
                 Return False
             End Try
 
