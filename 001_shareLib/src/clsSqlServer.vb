@@ -66,13 +66,15 @@ Public Class clsSqlServer
     Public Sub exGetConnectionInfo(ByVal strFileName As String)
         Try
             Dim xs As New System.Xml.Serialization.XmlSerializer(GetType(clsConnectionInfo()))
-            Dim fs As New System.IO.FileStream(strFileName, System.IO.FileMode.Open)
-            Dim settings As New System.Xml.XmlReaderSettings()
-            settings.DtdProcessing = System.Xml.DtdProcessing.Prohibit
-            settings.XmlResolver = Nothing
-            Dim obj As clsConnectionInfo() = xs.Deserialize(System.Xml.XmlReader.Create(fs, settings))
-            m_connectionInfo = obj
-            fs.Close()
+            Using fs As New System.IO.FileStream(strFileName, System.IO.FileMode.Open)
+                Dim settings As New System.Xml.XmlReaderSettings()
+                settings.DtdProcessing = System.Xml.DtdProcessing.Prohibit
+                settings.XmlResolver = Nothing
+                Using reader As System.Xml.XmlReader = System.Xml.XmlReader.Create(fs, settings)
+                    Dim obj As clsConnectionInfo() = xs.Deserialize(reader)
+                    m_connectionInfo = obj
+                End Using
+            End Using
         Catch ex As Exception
             clsException.fnException(Application.ProductName, Me.GetType().Name & "." & System.Reflection.MethodInfo.GetCurrentMethod().Name, True, "")
         End Try
@@ -111,6 +113,7 @@ Public Class clsSqlServer
             m_SqlCon = New SqlClient.SqlConnection
             m_SqlCon.ConnectionString = exGetConnectionString(strConnKey)
             If m_SqlCon.ConnectionString = "" Then
+                m_SqlCon = Nothing
                 Return False
             End If
 
@@ -119,9 +122,11 @@ Public Class clsSqlServer
             Return True
         Catch ex As Exception
             clsException.fnException(Application.ProductName, Me.GetType().Name & "." & System.Reflection.MethodInfo.GetCurrentMethod().Name, True, "")
+            If m_SqlCon IsNot Nothing Then m_SqlCon.Close()
+            m_SqlCon = Nothing
             Return False
         Finally
-            m_SqlCon.Close()
+            If m_SqlCon IsNot Nothing Then m_SqlCon.Close()
         End Try
     End Function
 
