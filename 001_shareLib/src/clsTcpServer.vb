@@ -207,7 +207,11 @@ Public Class clsTcpServer
 
         ' Re-armed after every accept, rejected clients included; without it the server stops
         ' taking connections after the first one.
-        m_SockServer.BeginAccept(AddressOf fnAcceptCallback, Nothing)
+        SyncLock m_SyncSocket
+            If m_SockServer IsNot Nothing Then
+                m_SockServer.BeginAccept(AddressOf fnAcceptCallback, Nothing)
+            End If
+        End SyncLock
     End Sub
 
     Private Sub OnDisconnected(ByVal sender As Object, ByVal e As EventArgs)
