@@ -57,8 +57,8 @@ Public Class dgvDateTimePickerEditingControl
         Select Case (keyData And Keys.KeyCode)
             Case _
                 Keys.Escape, _
-                Keys.Up, _
-                Keys.Down
+                Keys.Tab, _
+                Keys.Enter
                 Return False
 
             Case Else
