@@ -579,9 +579,9 @@ Public Class exDataGridView
     ''' <param name="strExcludeColumn">フィルタをかけない列名</param>
     Public Sub fnExcludeHeaderFilter(strExcludeColumn() As String)
         Try
-            ' When m_columnInfo is Nothing, it is built from the current columns without writing
-            ' the file.
-            If m_columnInfo Is Nothing Then fnSaveColumnInfo(False)
+            ' When m_columnInfo is Nothing or empty, it is built from the current columns without
+            ' writing the file.
+            If m_columnInfo Is Nothing OrElse m_columnInfo.Length = 0 Then fnSaveColumnInfo(False)
 
             For ii As Integer = 0 To m_columnInfo.Length - 1
                 ' Every entry is rewritten: names in the list get False, and all others get True.
@@ -619,6 +619,8 @@ Public Class exDataGridView
             sf.LineAlignment = StringAlignment.Center
             r = New Rectangle(r.Left, r.Top, r.Width - 16, r.Height)
             g.DrawString(Me.Columns(e.ColumnIndex).HeaderText, Me.Font, Brushes.Black, CType(r, RectangleF), sf)
+            sf.Dispose()
+            g.Dispose()
 
             Dim dlg As exDataGridViewHeaderMenu = New exDataGridViewHeaderMenu
             Dim evtArg As clsDataGridHeaderMenuEvtArg = _
@@ -626,10 +628,10 @@ Public Class exDataGridView
                     Me.Columns(e.ColumnIndex).DataPropertyName, _
                     Me.Columns(e.ColumnIndex).HeaderText _
             )
-            ' Or evaluates both sides, so m_columnInfo needs an entry at this column index even
-            ' when header filtering is off. Without one, the exception is logged and no dialog
+            ' OrElse skips the lookup when header filtering is off; with it on, m_columnInfo needs
+            ' an entry at this column index. Without one, the exception is logged and no dialog
             ' opens.
-            If Not exHeaderFilter Or Not m_columnInfo(e.ColumnIndex).Filter Then
+            If Not exHeaderFilter OrElse Not m_columnInfo(e.ColumnIndex).Filter Then
                 ' Without filtering, rows 3 and 4 collapse and OK is disabled, leaving only the
                 ' menu commands.
                 dlg.Label2.Visible = False
@@ -772,8 +774,9 @@ Public Class exDataGridView
                 If e.ColumnIndex = -1 Then
                     fnDrawHalfRect(e.Graphics, e.CellBounds, Color.FromArgb(255, 102, 107, 184), Color.FromArgb(255, 27, 35, 147), Pens.DarkBlue)
 
-                    Dim f As Font = New Font(Me.Font.FontFamily, 8)
-                    e.Graphics.DrawString(m_strMenu, f, New SolidBrush(Color.White), CType(e.CellBounds, RectangleF), sf)
+                    Using f As Font = New Font(Me.Font.FontFamily, 8)
+                        e.Graphics.DrawString(m_strMenu, f, Brushes.White, CType(e.CellBounds, RectangleF), sf)
+                    End Using
 
                 Else
                     If Not exColumnMenu Then Exit Sub
