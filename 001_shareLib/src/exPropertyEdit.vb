@@ -234,9 +234,9 @@ Public Class exPropertyEdit
         Catch ex As Exception
             clsException.fnException(Application.ProductName, Me.GetType.Name + "." + System.Reflection.MethodBase.GetCurrentMethod.Name, True, "")
         Finally
-            ' Focus moves to the editor on every call, even after an exception, so each relayout
-            ' also sets focus on editors as they are positioned.
-            config.exEditor.Focus()
+            ' Focus moves to the editor only while this control already holds the focus, even
+            ' after an exception, so a relayout does not take focus from other controls.
+            If Me.ContainsFocus Then config.exEditor.Focus()
         End Try
     End Sub
 
@@ -433,6 +433,7 @@ Public Class exPropertyEdit
             Next
             g.DrawLine(Pen1, scrPanel.Left, nItemCount * m_nCellHeight, scrPanel.Width, nItemCount * m_nCellHeight)
             g.DrawLine(Pen1, m_nSplitter, 0, m_nSplitter, nItemCount * m_nCellHeight - 1)
+            Pen1.Dispose()
 
         Catch ex As Exception
             clsException.fnException(Application.ProductName, Me.GetType.Name + "." + System.Reflection.MethodBase.GetCurrentMethod.Name, True, "")
@@ -446,23 +447,34 @@ Public Class exPropertyEdit
     ''' <param name="g"></param>
     ''' <remarks></remarks>
     Private Sub exPaintSelect(ByVal config As clsPropertyConfig, ByVal nIndex As Integer, Optional ByVal g As Graphics = Nothing)
+        Dim gOwn As Graphics = Nothing
         Try
-            If g Is Nothing Then g = Me.scrPanel.CreateGraphics()
+            If g Is Nothing Then
+                gOwn = Me.scrPanel.CreateGraphics()
+                g = gOwn
+            End If
             Dim fgcolor As Color = IIf(m_nSelectedIndex = nIndex, Color.FromKnownColor(KnownColor.HighlightText), config.exPropertyNameForeColor)
             Dim bgcolor As Color = IIf(m_nSelectedIndex = nIndex, Color.FromKnownColor(KnownColor.Highlight), config.exPropertyNameBackColor)
             Dim rect1 As New Rectangle(SplitContainer1.Panel1.Left, nIndex * m_nCellHeight, m_nSplitter, m_nCellHeight)
 
             ' The fill starts 1 px below the row top and is 1 px shorter, leaving the grid line at
             ' the top of the row visible.
-            g.FillRectangle(New SolidBrush(bgcolor), New Rectangle(rect1.Left, rect1.Top + 1, rect1.Width, rect1.Height - 1))
+            Using brBack As New SolidBrush(bgcolor)
+                g.FillRectangle(brBack, New Rectangle(rect1.Left, rect1.Top + 1, rect1.Width, rect1.Height - 1))
+            End Using
 
-            Dim sf As StringFormat = New StringFormat()
-            sf.LineAlignment = System.Drawing.StringAlignment.Center
-            sf.FormatFlags = StringFormatFlags.NoWrap
+            Using sf As StringFormat = New StringFormat()
+                sf.LineAlignment = System.Drawing.StringAlignment.Center
+                sf.FormatFlags = StringFormatFlags.NoWrap
 
-            g.DrawString(config.exPropertyDescriptor.DisplayName, Me.Font, New SolidBrush(fgcolor), New Rectangle(rect1.Left + 1, rect1.Top + 1, rect1.Width - 3, rect1.Height), sf)
+                Using brFore As New SolidBrush(fgcolor)
+                    g.DrawString(config.exPropertyDescriptor.DisplayName, Me.Font, brFore, New Rectangle(rect1.Left + 1, rect1.Top + 1, rect1.Width - 3, rect1.Height), sf)
+                End Using
+            End Using
         Catch ex As Exception
             clsException.fnException(Application.ProductName, Me.GetType.Name + "." + System.Reflection.MethodBase.GetCurrentMethod.Name, True, "")
+        Finally
+            If gOwn IsNot Nothing Then gOwn.Dispose()
         End Try
     End Sub
 
@@ -474,8 +486,12 @@ Public Class exPropertyEdit
     ''' <param name="g"></param>
     ''' <remarks></remarks>
     Private Sub exPaintValue(ByVal config As clsPropertyConfig, ByVal nIndex As Integer, Optional ByVal g As Graphics = Nothing)
+        Dim gOwn As Graphics = Nothing
         Try
-            If g Is Nothing Then g = Me.CreateGraphics()
+            If g Is Nothing Then
+                gOwn = Me.scrPanel.CreateGraphics()
+                g = gOwn
+            End If
             Dim v As Object = m_obj.GetType.GetProperty(config.exPropertyDescriptor.Name).GetValue(m_obj, Nothing)
             Dim event_Arg As New clsPropEditorEvtArg(v, config)
 
@@ -487,15 +503,22 @@ Public Class exPropertyEdit
 
             Dim rect1 As New Rectangle(m_nSplitter + 1, nIndex * m_nCellHeight, Me.Width - m_nSplitter, m_nCellHeight)
 
-            g.FillRectangle(New SolidBrush(bgcolor), New Rectangle(rect1.Left, rect1.Top + 1, rect1.Width, rect1.Height - 1))
+            Using brBack As New SolidBrush(bgcolor)
+                g.FillRectangle(brBack, New Rectangle(rect1.Left, rect1.Top + 1, rect1.Width, rect1.Height - 1))
+            End Using
 
-            Dim sf As StringFormat = New StringFormat()
-            sf.LineAlignment = System.Drawing.StringAlignment.Center
-            sf.FormatFlags = StringFormatFlags.NoWrap
+            Using sf As StringFormat = New StringFormat()
+                sf.LineAlignment = System.Drawing.StringAlignment.Center
+                sf.FormatFlags = StringFormatFlags.NoWrap
 
-            g.DrawString(CStr(event_Arg.exFormattedValue), Me.Font, New SolidBrush(fgcolor), New Rectangle(rect1.Left + 1, rect1.Top + 1, rect1.Width - 3, rect1.Height), sf)
+                Using brFore As New SolidBrush(fgcolor)
+                    g.DrawString(CStr(event_Arg.exFormattedValue), Me.Font, brFore, New Rectangle(rect1.Left + 1, rect1.Top + 1, rect1.Width - 3, rect1.Height), sf)
+                End Using
+            End Using
         Catch ex As Exception
             clsException.fnException(Application.ProductName, Me.GetType.Name + "." + System.Reflection.MethodBase.GetCurrentMethod.Name, True, "")
+        Finally
+            If gOwn IsNot Nothing Then gOwn.Dispose()
         End Try
     End Sub
 
@@ -743,7 +766,7 @@ Public Class exPropertyEdit
                 End If
                 ' 項目の値を書き換える
                 If Config.exLabelValue IsNot Nothing Then
-                    Config.exLabelValue.Invalidate()
+                    scrPanel.Invalidate(New Rectangle(m_nSplitter + 1, nIndex * m_nCellHeight, scrPanel.Width - m_nSplitter, m_nCellHeight))
                 Else
                     exPaintValue(Config, nIndex)
                 End If
