@@ -77,7 +77,7 @@ Public Class frmChildBase
         ByRef m As System.Windows.Forms.Message)
         ' Drops WM_SYSCOMMAND SC_CLOSE, so the system-menu close and Alt+F4 do nothing; every
         ' other message is passed on.
-        If (m.Msg = &H112 And _
+        If (m.Msg = &H112 AndAlso _
             m.WParam.ToInt32() = &HF060) = False Then
 
             MyBase.WndProc(m)
