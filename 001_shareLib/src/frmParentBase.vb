@@ -234,6 +234,9 @@ Public Class frmParentBase
             tsbItem.Text = CType(IIf(bEnabled = False, m_strToolText2(index), m_strToolText1(index)), String)
             tsbItem.Image = CType(IIf(bEnabled = False, ImageList1.Images.Item(0), ImageList1.Images.Item(index + 1)), Image)
             tsbItem.AutoToolTip = bEnabled
+            tsbItem.ForeColor = CType(IIf(bEnabled = False, _
+                                          System.Drawing.Color.FromKnownColor(System.Drawing.KnownColor.ControlDark), _
+                                          System.Drawing.Color.FromKnownColor(System.Drawing.KnownColor.WindowText)), Drawing.Color)
 
         Catch ex As System.Exception
             clsException.fnException(Application.ProductName, Me.GetType.BaseType.Name & "." & System.Reflection.MethodBase.GetCurrentMethod().Name, True, "")
@@ -270,7 +273,7 @@ Public Class frmParentBase
                 tsbItem.Text = CType(IIf(strAryText(i) = "0", m_strToolText2(i), m_strToolText1(i)), String)
                 tsbItem.Image = CType(IIf(strAryText(i) = "0", ImageList1.Images.Item(0), ImageList1.Images.Item(i + 1)), Image)
                 tsbItem.AutoToolTip = CType(IIf(strAryText(i) = "0", False, True), Boolean)
-                ' Unlike the key overload, this overload also greys out the button text.
+                ' Like the key overload, this overload also greys out the button text.
                 tsbItem.ForeColor = CType(IIf(strAryText(i) = "0", _
                                               System.Drawing.Color.FromKnownColor(System.Drawing.KnownColor.ControlDark), _
                                               System.Drawing.Color.FromKnownColor(System.Drawing.KnownColor.WindowText)), Drawing.Color)
