@@ -108,10 +108,11 @@ Public Class clsCommon
                 Case "SSH_SFTP"
                     Dim pwMethod As New PasswordAuthenticationMethod(USER_NAME, HOST_PASSWORD)
                     Dim ci As New ConnectionInfo(HOST_NAME, SSH_PORT, USER_NAME, pwMethod)
-                    Dim sftp As New SftpClient(ci)
-                    sftp.Connect()
-                    strText = sftp.ReadAllText(strFullPath)
-                    sftp.Disconnect()
+                    Using sftp As New SftpClient(ci)
+                        sftp.Connect()
+                        strText = sftp.ReadAllText(strFullPath)
+                        sftp.Disconnect()
+                    End Using
                 Case "HTTP"
                     Dim url As String = "http://www.workplan-host.example/workplan/get_file.php"
                     Dim params As String = "type=getfile&name=" & strFullPath
@@ -175,7 +176,7 @@ Public Class clsCommon
                     Dim sftps As IEnumerable(Of SftpFile) = sftp.ListDirectory("/home/wpuser/www/workplan/DownLoader")
                     For Each sftpFile As SftpFile In sftps
                         If sftpFile.Name = "." OrElse sftpFile.Name = ".." Then Continue For
-                        Dim writer = IO.File.OpenWrite(DOWNLOADER_DIR & sftpFile.Name)
+                        Dim writer = IO.File.Create(DOWNLOADER_DIR & sftpFile.Name)
                         sftp.DownloadFile(sftpFile.FullName, writer)
                         writer.Close()
                     Next
@@ -377,27 +378,26 @@ Public Class clsCommon
     Public Shared Sub fnDrawString(ByVal g As Graphics, ByVal strText As String, ByVal colText As Color,
                             ByVal sa As StringAlignment, ByVal saLine As StringAlignment, sff As StringFormatFlags, ByVal rect As Rectangle, Optional ByVal size As Single = 9, Optional ByVal bClip As Boolean = True)
         Try
-            Dim fnt As New Font("メイリオ", size, FontStyle.Regular)
-            Dim sf As New StringFormat()
-            sf.Alignment = sa
-            sf.LineAlignment = saLine
-            sf.FormatFlags = sff
-            'Mono (libgdiplus) は縦書きを矩形の外に描くため、1文字ずつ改行して縦に並べる
-            If (sff And StringFormatFlags.DirectionVertical) <> 0 AndAlso Type.GetType("Mono.Runtime") IsNot Nothing Then
-                strText = String.Join(Of Char)(vbCrLf, strText & "")
-                sf.FormatFlags = sff And Not StringFormatFlags.DirectionVertical
-                sf.Alignment = saLine
-                sf.LineAlignment = sa
-            End If
+            Using fnt As New Font("メイリオ", size, FontStyle.Regular), sf As New StringFormat(), brush As New SolidBrush(colText)
+                sf.Alignment = sa
+                sf.LineAlignment = saLine
+                sf.FormatFlags = sff
+                'Mono (libgdiplus) は縦書きを矩形の外に描くため、1文字ずつ改行して縦に並べる
+                If (sff And StringFormatFlags.DirectionVertical) <> 0 AndAlso Type.GetType("Mono.Runtime") IsNot Nothing Then
+                    strText = String.Join(Of Char)(vbCrLf, strText & "")
+                    sf.FormatFlags = sff And Not StringFormatFlags.DirectionVertical
+                    sf.Alignment = saLine
+                    sf.LineAlignment = sa
+                End If
 
-            Dim brush As New SolidBrush(colText)
-            If bClip Then
-                g.SetClip(rect, System.Drawing.Drawing2D.CombineMode.Replace)
-                g.DrawString(strText, fnt, brush, rect, sf)
-                g.ResetClip()
-            Else
-                g.DrawString(strText, fnt, brush, rect, sf)
-            End If
+                If bClip Then
+                    g.SetClip(rect, System.Drawing.Drawing2D.CombineMode.Replace)
+                    g.DrawString(strText, fnt, brush, rect, sf)
+                    g.ResetClip()
+                Else
+                    g.DrawString(strText, fnt, brush, rect, sf)
+                End If
+            End Using
 
         Catch ex As Exception
             Call clsException.fnException(Application.ProductName, "clsCommon.." & System.Reflection.MethodInfo.GetCurrentMethod().Name, True, "")
