@@ -41,7 +41,6 @@ Public Class clsExcel
     ''' Every clsExcel starts its own Excel process, which fnCloseOutput quits.
     ''' </summary>
     Private Sub fnConstrustor()
-        m_xlsOutputApp = New Excel.Application
         m_xlsOutputApp = CreateObject("Excel.Application")
     End Sub
 
@@ -168,8 +167,8 @@ Public Class clsExcel
     ''' <remarks></remarks>
     Sub fnCopyStampTemplate(strStampSheet As String)
         Dim m_xlsApp As Excel.Application
-        Dim m_xlsBook As Excel.Workbook
-        Dim m_xlsTmplSheet As Excel.Worksheet
+        Dim m_xlsBook As Excel.Workbook = Nothing
+        Dim m_xlsTmplSheet As Excel.Worksheet = Nothing
         Dim strTmplStampName As String
         Dim nPage As Integer
         Dim nRowCnt As Integer
@@ -177,29 +176,34 @@ Public Class clsExcel
         ' The stamp workbook is opened in a separate Excel instance, which is quit at the end of
         ' this method.
         m_xlsApp = CreateObject("Excel.Application")
-        strTmplStampName = String.Format("{0}印鑑欄テンプレート_{1}.xlsx", clsCommon.TEMPLATE_DIR, clsCommon.HOSPITAL_NAME)
-        m_xlsBook = m_xlsApp.Workbooks.Open(strTmplStampName)
-        m_xlsTmplSheet = m_xlsBook.Worksheets(strStampSheet)
+        Try
+            strTmplStampName = String.Format("{0}印鑑欄テンプレート_{1}.xlsx", clsCommon.TEMPLATE_DIR, clsCommon.HOSPITAL_NAME)
+            m_xlsBook = m_xlsApp.Workbooks.Open(strTmplStampName)
+            m_xlsTmplSheet = m_xlsBook.Worksheets(strStampSheet)
 
-        nPage = 1
-        ' Since nPage is 1, only row 1 of the stamp sheet is copied, and only its formats are
-        ' pasted.
-        m_xlsTmplSheet.Range(String.Format("1:{0}", nPage)).Copy()
-        m_xlsOutputSheet.Range("A1").PasteSpecial(Excel.XlPasteType.xlPasteFormats)
-        For nRowCnt = 1 To nPage
-            ' Row heights are copied one by one from the stamp sheet.
-            m_xlsOutputSheet.Rows(nRowCnt).RowHeight = m_xlsTmplSheet.Rows(nRowCnt).RowHeight
-        Next
+            nPage = 1
+            ' Since nPage is 1, only row 1 of the stamp sheet is copied, and only its formats are
+            ' pasted.
+            m_xlsTmplSheet.Range(String.Format("1:{0}", nPage)).Copy()
+            m_xlsOutputSheet.Range("A1").PasteSpecial(Excel.XlPasteType.xlPasteFormats)
+            For nRowCnt = 1 To nPage
+                ' Row heights are copied one by one from the stamp sheet.
+                m_xlsOutputSheet.Rows(nRowCnt).RowHeight = m_xlsTmplSheet.Rows(nRowCnt).RowHeight
+            Next
 
-        Marshal.ReleaseComObject(m_xlsTmplSheet)
-        ' Copy mode is cancelled before the stamp book closes because the clipboard still
-        ' references its range.
-        m_xlsApp.Application.CutCopyMode = False
-        m_xlsBook.Close(False)
-        Marshal.ReleaseComObject(m_xlsBook)
-        m_xlsApp.Workbooks.Close()
-        m_xlsApp.Quit()
-        Marshal.ReleaseComObject(m_xlsApp)
+        Finally
+            If m_xlsTmplSheet IsNot Nothing Then Marshal.ReleaseComObject(m_xlsTmplSheet)
+            ' Copy mode is cancelled before the stamp book closes because the clipboard still
+            ' references its range.
+            m_xlsApp.Application.CutCopyMode = False
+            If m_xlsBook IsNot Nothing Then
+                m_xlsBook.Close(False)
+                Marshal.ReleaseComObject(m_xlsBook)
+            End If
+            m_xlsApp.Workbooks.Close()
+            m_xlsApp.Quit()
+            Marshal.ReleaseComObject(m_xlsApp)
+        End Try
 
         m_xlsTmplSheet = Nothing
         m_xlsBook = Nothing
@@ -300,7 +304,7 @@ Public Class clsExcel
     ''' <param name="nRangeTo">end line</param>
     ''' <remarks></remarks>
     Public Shared Sub fnLineDelete(xlSheet As Excel.Worksheet, nRangeFrom As Integer, nRangeTo As Integer)
-        xlSheet.Range(String.Format("{0}:{1}", nRangeFrom, nRangeTo)).Borders.LineStyle = Nothing
+        xlSheet.Range(String.Format("{0}:{1}", nRangeFrom, nRangeTo)).Borders.LineStyle = Excel.XlLineStyle.xlLineStyleNone
     End Sub
 
     ''' <summary>
@@ -525,11 +529,11 @@ Public Class clsExcel
     End Sub
     Public Shared Sub fnFreeMergeCells(xlsApp As Excel.Application, xlsSheet As Excel.Worksheet,
                                    range0 As String, range1 As String, range2 As String, range3 As String)
-        ' This also sets MergeCells to True, the same as fnMergeCells.
+        ' This sets MergeCells to False, the opposite of fnMergeCells.
         xlsApp.DisplayAlerts = False
         xlsSheet.Range(String.Format("{0}{1}:{2}{3}",
                                      clsExcel.fnNum2Alphabet(CInt(range0)), range1,
-                                      clsExcel.fnNum2Alphabet(CInt(range2)), range3)).MergeCells = True
+                                      clsExcel.fnNum2Alphabet(CInt(range2)), range3)).MergeCells = False
         xlsApp.DisplayAlerts = True
     End Sub
 End Class

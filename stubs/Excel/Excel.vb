@@ -24,6 +24,7 @@ End Enum
 Public Enum XlLineStyle
     xlContinuous = 1
     xlDot = -4118
+    xlLineStyleNone = -4142
 End Enum
 
 Public Enum XlBorderWeight
@@ -271,7 +272,7 @@ Public Class Borders
         End Get
     End Property
 
-    ' Nothing clears every border of the range.
+    ' xlLineStyleNone clears every border of the range.
     Public WriteOnly Property LineStyle As Object
         Set(value As Object)
             m_rng.Style.Border.OutsideBorder = XLBorderStyleValues.None
