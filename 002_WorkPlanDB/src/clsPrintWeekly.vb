@@ -274,13 +274,7 @@ Public Class clsPrintWeekly
             Dim book = String.Format("{0}～{1}.xlsx", Date.Parse(ht.Item("日付")).ToString("yyyyMMdd"), TITLE)
             m_excelObj.fnExecute("保存", book)
 
-            Dim startInfo As New ProcessStartInfo With {
-                .Arguments = String.Concat("""", clsCommon.EXCEL_DIR, book, """"),
-                .FileName = "Excel.exe"
-                }
-            Dim hwnd = Diagnostics.Process.Start(startInfo).MainWindowHandle
-            ' An insert-after value of -1 places the opened Excel window topmost.
-            clsPrint.SetWindowPos(CInt(hwnd), -1, 0, 0, 0, 0, 0)
+            fnOpenBook(clsCommon.EXCEL_DIR & book)
             ' An empty string means success. On failure the exception message is returned instead.
             fnPrint = ""
         Catch ex As Exception
@@ -368,7 +362,8 @@ Public Class clsPrintWeekly
             End While
             objSql.exDataSet.Tables("print_work_plan").AcceptChanges()
         Catch ex As Exception
-            '何もしない
+            '呼び出し元に通知する
+            Throw
         End Try
     End Sub
 
