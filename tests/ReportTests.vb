@@ -66,7 +66,7 @@ Public Class ReportTests
     <Fact>
     Public Sub YearHoldsNameOfMonth()
         Assert.Equal("", New clsPrintYearHalf("（上半期）").fnPrint(fnArg("2026/12/01")))
-        Assert.Equal("年間業務計画表（上半期）!山田", fnCell("2026年度　年間業務計画表.xlsx", "G6"))
+        Assert.Equal("年間業務計画表（上半期）!山田", fnCell("2026年度　年間業務計画表（上半期）.xlsx", "G6"))
         Assert.Equal("", New clsPrintYear().fnPrint(fnArg("2026/12/01")))
         Assert.Equal("年間業務計画表!山田", fnCell("2026年度　年間業務計画表.xlsx", "G6"))
     End Sub

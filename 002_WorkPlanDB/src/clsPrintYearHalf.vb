@@ -189,9 +189,9 @@ Public Class clsPrintYearHalf
             'セルA1を選択した状態でシートに詰める
             m_excelObj.exOutputSheet.Range("A1").Activate()
 
-            ' The name has no half-year suffix, so both halves of one fiscal year get the same
-            ' file name.
-            Dim strFilename As String = String.Format("{0}　{1}.xlsx", DateTime.Parse(ht("日付")).ToString("yyyy年度"), TITLE)
+            ' The name carries the half-year suffix, so the two halves of one fiscal year get
+            ' different file names.
+            Dim strFilename As String = String.Format("{0}　{1}{2}.xlsx", DateTime.Parse(ht("日付")).ToString("yyyy年度"), TITLE, m_strHalfType)
             m_excelObj.fnExecute(ht("動作"), strFilename)
 
             Dim pi As ProcessStartInfo = New ProcessStartInfo()
