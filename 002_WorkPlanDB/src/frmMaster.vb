@@ -317,6 +317,7 @@ Public Class frmMaster
                 Dim rc = New Rectangle(e.Bounds.Left + 3, e.Bounds.Top + 3, 13, 13)
                 rc.Width = rc.Height
                 e.Graphics.FillRectangle(sb, rc)
+                sb.Dispose()
                 e.Graphics.DrawRectangle(Pens.Black, rc)
                 rc = e.Bounds
                 rc.Width -= rc.Height
@@ -336,6 +337,8 @@ Public Class frmMaster
                 e.Graphics.SetClip(rc, Drawing2D.CombineMode.Replace)
                 sb = New SolidBrush(textColor)
                 e.Graphics.DrawString(row("name"), fontDefault, sb, rc)
+                sb.Dispose()
+                fontDefault.Dispose()
                 e.Graphics.ResetClip()
                 e.DrawFocusRectangle()
             End With
