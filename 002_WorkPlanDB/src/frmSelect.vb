@@ -173,15 +173,26 @@ Public Class frmSelect
             '日勤シフト
             Dim dRowK As DataRow()
             Dim dRowP As DataRow()
+            Dim nItems As Integer = 0
             With clsInterface.DBObject
                 dRowK = .exDataSet.Tables("m_work").Select("work_id <> '' and enabled = True", "order_num")
-                dRowP = .exDataSet.Tables("m_position").Select("(category_id = '003' or category_id = '') and enabled = True")
+
+                ' Counting pass that mirrors the fill loop below: one cell per heading written plus
+                ' one cell per work.
+                Dim strPrev As String = ""
+                For Each f As DataRow In dRowK
+                    dRowP = .exDataSet.Tables("m_position").Select(String.Format("position_id = '{0}'", f("cb_position_id").ToString().Replace("'", "''")), "order_num")
+                    If dRowP.Length > 0 AndAlso strPrev <> dRowP(0)("long_name") Then
+                        strPrev = dRowP(0)("long_name")
+                        nItems = nItems + 1
+                    End If
+                    nItems = nItems + 1
+                Next
             End With
 
-            ' Rounds up. For example, 20 works + 5 positions = 25 gives 24 \ 14 + 1 = 2 columns,
-            ' and 0 items still give 1 column. dRowP here only sizes the table; it is reassigned
-            ' per work below.
-            Dim nRow As Integer = (dRowK.Length + dRowP.Length - 1) \ nCol + 1     '行数
+            ' Rounds up. For example, 20 works + 5 headings = 25 gives 24 \ 14 + 1 = 2 columns,
+            ' and 0 items still give 1 column.
+            Dim nRow As Integer = (nItems - 1) \ nCol + 1     '行数
 
             '新しいテーブルを作る
             With clsInterface.DBObject
