@@ -1814,7 +1814,7 @@ Public Class frmWeeklyWork
             '当該日付にエラーがある場合、エラー日付の文字列を作成する(1,000,000件の場合)
             For index As Integer = 0 To dgvEditor.Rows.Count - 1
                 '正常化処理はAM行のみ
-                If index Mod 2 = 1 Then
+                If index Mod 2 = 0 Then
                     ' Each call rechecks both rows of that day.
                     fnDuplicate(index)
                 End If
@@ -1902,7 +1902,7 @@ Public Class frmWeeklyWork
                             'もともと日付が一致なので、新しい行にコピーするだけ
                             CType(dgvEditor.Rows.Item(nPairRowIndex).DataBoundItem, DataRowView).Row.Item(rows(0)("position_id") & "_1") = strValue
                             'AMからPMと日付はクリアする
-                            CType(dgvEditor.Rows.Item(nOrgRowIndex).DataBoundItem, DataRowView).Row.Item(rows(0)("position_id") & "_1") = strValue
+                            CType(dgvEditor.Rows.Item(nOrgRowIndex).DataBoundItem, DataRowView).Row.Item(rows(0)("position_id") & "_1") = ""
 
                         End If
 
