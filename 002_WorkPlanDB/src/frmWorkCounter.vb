@@ -59,13 +59,14 @@ Public Class frmWorkCounter
             Dim objDB = clsInterface.DBObject   'shareLibのインターフェースの参照を返す
 
             Dim drs = objDB.exDataSet.Tables("m_work").Select(filterExpression:="", sort:="cb_position_id, work_id")
+            m_htSQL.Clear()
             For Each dr In drs
                 ' Each position id maps to a quoted, comma-separated list of its work names, such
                 ' as "'A', 'B'", for the IN filter.
                 If Not m_htSQL.ContainsKey(dr("cb_position_id")) Then
-                    m_htSQL(dr("cb_position_id")) = "'" & dr("work_name").ToString() & "'"
+                    m_htSQL(dr("cb_position_id")) = "'" & dr("work_name").ToString().Replace("'", "''") & "'"
                 Else
-                    m_htSQL(dr("cb_position_id")) += ", '" & dr("work_name").ToString() & "'"
+                    m_htSQL(dr("cb_position_id")) += ", '" & dr("work_name").ToString().Replace("'", "''") & "'"
                 End If
             Next
 
@@ -118,6 +119,9 @@ Public Class frmWorkCounter
                     rowNew("column_num") = Integer.Parse(drm_position("column_num"))
                     rowNew("position_id") = drm_position("position_id")
                     rowNew("am_pm") = nAMPM
+                    For nMonth As Integer = 1 To 12
+                        rowNew(String.Format("c{0}", nMonth)) = 0
+                    Next
 
                 Next
             Next
