@@ -57,63 +57,71 @@ Public Class frmDownLoader
                     Dim auth As New PasswordAuthenticationMethod(USER_NAME, HOST_PASSWORD)
                     Dim conInfo As New ConnectionInfo(HOST_NAME, SSH_PORT, USER_NAME, auth)
 
-                    Dim sftpCli As New SftpClient(conInfo)
-                    '   接続
-                    sftpCli.Connect()
-                    '  ディレクトリー配下のファイル一覧を取得
-                    For i = 0 To 1
+                    Using sftpCli As New SftpClient(conInfo)
+                        '   接続
+                        sftpCli.Connect()
+                        '  ディレクトリー配下のファイル一覧を取得
+                        For i = 0 To 1
 
-                        Dim files As IEnumerable(Of SftpFile) = sftpCli.ListDirectory(arrBin(i))
-                        Dim n As Integer = 0
-                        For Each objFile As SftpFile In files
-                            n += 1
+                            Dim files As IEnumerable(Of SftpFile) = sftpCli.ListDirectory(arrBin(i))
+                            Dim n As Integer = 0
+                            For Each objFile As SftpFile In files
+                                n += 1
 
-                            Label1.Text = String.Format("{0}/{1}をダウンロード中...", n, files.Count)
-                            Application.DoEvents()
+                                Label1.Text = String.Format("{0}/{1}をダウンロード中...", n, files.Count)
+                                Application.DoEvents()
 
-                            If objFile.Name <> "." And objFile.Name <> ".." And objFile.Name <> "WorkPlanDownLoader.exe" Then
-                                ' Write the text downloaded
-                                Dim sw As FileStream = File.Create(arrLocal(i) & objFile.Name)
-                                sftpCli.DownloadFile(objFile.FullName, sw)
-                                sw.Close()
+                                If objFile.Name <> "." And objFile.Name <> ".." And objFile.Name <> "WorkPlanDownLoader.exe" Then
+                                    ' Write the text downloaded
+                                    Using sw As FileStream = File.Create(arrLocal(i) & objFile.Name)
+                                        sftpCli.DownloadFile(objFile.FullName, sw)
+                                    End Using
 
-                            End If
+                                End If
+                            Next
                         Next
-                    Next
-                    sftpCli.Disconnect()
+                        sftpCli.Disconnect()
+                    End Using
 
                 Case "HTTP"
                     Dim arrRemote As String() = {"http://www.workplan.example/workplan/bin/", "http://www.workplan.example/workplan/template/"}
                     Dim strPhpUrl As String = "http://www.workplan.example/workplan/get_file.php"
                     For i = 0 To 1
-                        Dim objWC As New WebClient
-                        objWC.Encoding = Encoding.UTF8
-                        objWC.Headers.Add("Content-Type", "application/x-www-form-urlencoded")
+                        Dim arrFiles As String() = Nothing
+                        Using objWC As New WebClient
+                            objWC.Encoding = Encoding.UTF8
+                            objWC.Headers.Add("Content-Type", "application/x-www-form-urlencoded")
 
-                        Dim strBody As String = "type=getlistdirectory&name=" & arrBin(i) & "/*.*"
-                        Dim strTmp As String = objWC.UploadString(strPhpUrl, strBody)
-                        Dim arrFiles As String() = strTmp.Split(","c)
-                        objWC.Dispose()
+                            Dim strBody As String = "type=getlistdirectory&name=" & arrBin(i) & "/*.*"
+                            Dim strTmp As String = objWC.UploadString(strPhpUrl, strBody)
+                            arrFiles = strTmp.Split(","c)
+                        End Using
 
-                        Dim objWCDownload As New WebClient()
-                        Dim n As Integer = 0
-                        For Each strFN As String In arrFiles
-                            n += 1
+                        Using objWCDownload As New WebClient()
+                            Dim n As Integer = 0
+                            For Each strFN As String In arrFiles
+                                n += 1
 
-                            Label1.Text = String.Format("{0}/{1}をダウンロード中...", n, arrFiles.Length)
-                            Application.DoEvents()
+                                Label1.Text = String.Format("{0}/{1}をダウンロード中...", n, arrFiles.Length)
+                                Application.DoEvents()
 
-                            If strFN <> "" Then
-                                Dim arrFN As String() = strFN.Split("/"c)
-                                strFN = arrFN(arrFN.Length - 1)
-                                objWCDownload.DownloadFile(arrRemote(i) & strFN, arrLocal(i) & strFN)
-                            End If
-                        Next
-                        objWCDownload.Dispose()
+                                If strFN <> "" Then
+                                    Dim arrFN As String() = strFN.Split("/"c)
+                                    strFN = arrFN(arrFN.Length - 1)
+                                    objWCDownload.DownloadFile(arrRemote(i) & strFN, arrLocal(i) & strFN)
+                                End If
+                            Next
+                        End Using
                     Next
             End Select
             '   バージョン番号テキストファイルをダウンロード
-            arrVersion = fnReadTextFileFromServer(arrBin(0) & "/" & "version.txt").Split(CChar(vbTab))
+            Dim strVersionText As String = fnReadTextFileFromServer(arrBin(0) & "/" & "version.txt")
+            If strVersionText Is Nothing Then
+                btnOK.Enabled = True
+                btnCancel.Enabled = True
+                Exit Sub
+            End If
+            arrVersion = strVersionText.Split(CChar(vbTab))
             fnWriteVersion(arrVersion)
             Label1.Text = "業務配置計画を起動します"
             Application.DoEvents()
@@ -122,6 +130,8 @@ Public Class frmDownLoader
 
         Catch ex As Exception
             MsgBox(ex.Message)
+            btnOK.Enabled = True
+            btnCancel.Enabled = True
         Finally
             Me.Cursor = Cursors.Default
         End Try
@@ -137,12 +147,13 @@ Public Class frmDownLoader
                 Case "SSH_SFTP"
                     Dim auth As New PasswordAuthenticationMethod(USER_NAME, HOST_PASSWORD)
                     Dim conInfo As New ConnectionInfo(HOST_NAME, SSH_PORT, USER_NAME, auth)
-                    Dim sftpCLI As New SftpClient(conInfo)
-                    sftpCLI.Connect()
+                    Using sftpCLI As New SftpClient(conInfo)
+                        sftpCLI.Connect()
 
 
-                    strBuf = sftpCLI.ReadAllText(strFullPath)
-                    sftpCLI.Disconnect()
+                        strBuf = sftpCLI.ReadAllText(strFullPath)
+                        sftpCLI.Disconnect()
+                    End Using
                 Case "HTTP"
                     Dim strPhpUrl As String = "http://www.workplan.example/workplan/get_file.php"
                     Dim strBody As String = "type=getfile&name=" & strFullPath
