@@ -239,13 +239,7 @@ Public Class clsPrintCare
 
             m_excelObj.fnExecute(CStr(ht.Item("動作")), $"{curr_year}年度　{TITLE}.xlsx")
 
-            Dim pid As Integer
-            pid = CInt(Process.Start(New ProcessStartInfo With {
-               .FileName = "Excel.exe",
-               .Arguments = $"""{clsCommon.EXCEL_DIR}{curr_year}年度　{TITLE}.xlsx"""
-            }).MainWindowHandle)
-            ' Passing -1 as the insert-after argument asks for the window to be placed topmost.
-            SetWindowPos(pid, -1, 0, 0, 0, 0, 0)
+            fnOpenBook($"{clsCommon.EXCEL_DIR}{curr_year}年度　{TITLE}.xlsx")
 
         Catch ex As Exception
             ' The caller gets the error message as the result. An empty string means the sheet was

@@ -427,10 +427,7 @@ Public Class clsPrintMonthly
             Dim strBookName As String = $"{System.DateTime.Parse(ht("日付")).ToString("yyyy年M月")}　{TITLE}.xlsx"
             m_excelObj.fnExecute(ht("動作"), strBookName)
 
-            ' -1 as the insert-after handle is HWND_TOPMOST, placing the Excel window above other
-            ' windows.
-            SetWindowPos(CInt(Process.Start(New ProcessStartInfo With {.Arguments = """" & EXCEL_DIR & strBookName & """", .FileName = "Excel.exe"}).MainWindowHandle) _
-                , -1, 0, 0, 0, 0, 0)
+            fnOpenBook(EXCEL_DIR & strBookName)
             ' An empty string means success. On failure the exception message is returned instead
             ' of thrown.
             Return ""

@@ -232,7 +232,7 @@ Public Class clsPrintMonthly2
             'ファイル出力・印刷・プレビュー
             strFile = String.Format("{0}　{1}.xlsx", Date.Parse(CStr(ht("日付"))).ToString("yyyy年M月"), TITLE)
             Call m_excelObj.fnExecute(CStr(ht("動作")), strFile)
-            Call SetWindowPos(CInt(Process.Start(New ProcessStartInfo With {.Arguments = """" & clsCommon.EXCEL_DIR & strFile & """", .FileName = "Excel.exe"}).MainWindowHandle), -1, 0, 0, 0, 0, 0)
+            Call fnOpenBook(clsCommon.EXCEL_DIR & strFile)
 
             Return ""
 

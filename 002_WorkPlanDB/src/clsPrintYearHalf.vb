@@ -194,12 +194,7 @@ Public Class clsPrintYearHalf
             Dim strFilename As String = String.Format("{0}　{1}{2}.xlsx", DateTime.Parse(ht("日付")).ToString("yyyy年度"), TITLE, m_strHalfType)
             m_excelObj.fnExecute(ht("動作"), strFilename)
 
-            Dim pi As ProcessStartInfo = New ProcessStartInfo()
-            pi.Arguments = """" & clsCommon.EXCEL_DIR & strFilename & """"
-            pi.FileName = "Excel.exe"
-            Dim p As Process = Process.Start(pi)
-            ' -1 is HWND_TOPMOST, which keeps the opened workbook above other windows.
-            SetWindowPos(p.MainWindowHandle.ToInt32, -1, 0, 0, 0, 0, 0)
+            fnOpenBook(clsCommon.EXCEL_DIR & strFilename)
 
             Return ""
         Catch ex As Exception
