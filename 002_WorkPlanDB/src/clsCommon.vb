@@ -116,12 +116,12 @@ Public Class clsCommon
                 Case "HTTP"
                     Dim url As String = "http://www.workplan-host.example/workplan/get_file.php"
                     Dim params As String = "type=getfile&name=" & strFullPath
-                    Dim wc As New WebClient
-                    wc.Encoding = System.Text.Encoding.UTF8
-                    wc.Headers.Add("Content-Type", "application/x-www-form-urlencoded")
-                    Dim responseBytes As String = wc.UploadString(url, params)
-                    strText = responseBytes
-                    wc.Dispose()
+                    Using wc As New WebClient
+                        wc.Encoding = System.Text.Encoding.UTF8
+                        wc.Headers.Add("Content-Type", "application/x-www-form-urlencoded")
+                        Dim responseBytes As String = wc.UploadString(url, params)
+                        strText = responseBytes
+                    End Using
             End Select
             Return strText
         Catch ex As Exception
@@ -136,29 +136,30 @@ Public Class clsCommon
                 Case "SSH_SFTP"
                     Dim pwMethod As New PasswordAuthenticationMethod(USER_NAME, HOST_PASSWORD)
                     Dim ci As New ConnectionInfo(HOST_NAME, SSH_PORT, USER_NAME, pwMethod)
-                    Dim sftp As New SftpClient(ci)
-                    sftp.Connect()
-                    Dim sftps As IEnumerable(Of SftpFile) = sftp.ListDirectory("/home/wpuser/private/sql")
-                    For Each sftpFile As SftpFile In sftps
-                        If sftpFile.Name = "." OrElse sftpFile.Name = ".." Then Continue For
-                        SQL_STRINGS(sftpFile.Name) = sftp.ReadAllText(sftpFile.FullName)
-                    Next
-                    sftp.Disconnect()
+                    Using sftp As New SftpClient(ci)
+                        sftp.Connect()
+                        Dim sftps As IEnumerable(Of SftpFile) = sftp.ListDirectory("/home/wpuser/private/sql")
+                        For Each sftpFile As SftpFile In sftps
+                            If sftpFile.Name = "." OrElse sftpFile.Name = ".." Then Continue For
+                            SQL_STRINGS(sftpFile.Name) = sftp.ReadAllText(sftpFile.FullName)
+                        Next
+                        sftp.Disconnect()
+                    End Using
 
                 Case "HTTP"
                     Dim url As String = "http://www.workplan-host.example/workplan/get_file.php"
                     Dim params As String = "type=getlistdirectory&name=/home/wpuser/private/sql/*.sql"
-                    Dim wc As New WebClient
-                    wc.Encoding = System.Text.Encoding.UTF8
-                    wc.Headers.Add("Content-Type", "application/x-www-form-urlencoded")
-                    Dim responseBytes As String = wc.UploadString(url, params)
-                    Dim files = responseBytes.Split(","c)
-                    For Each filepath In files
-                        If filepath = "" Then Continue For
-                        Dim pathes = filepath.Split("/"c)
-                        SQL_STRINGS(pathes(pathes.Length - 1)) = fnReadTextFileFromServer(filepath)
-                    Next
-                    wc.Dispose()
+                    Using wc As New WebClient
+                        wc.Encoding = System.Text.Encoding.UTF8
+                        wc.Headers.Add("Content-Type", "application/x-www-form-urlencoded")
+                        Dim responseBytes As String = wc.UploadString(url, params)
+                        Dim files = responseBytes.Split(","c)
+                        For Each filepath In files
+                            If filepath = "" Then Continue For
+                            Dim pathes = filepath.Split("/"c)
+                            SQL_STRINGS(pathes(pathes.Length - 1)) = fnReadTextFileFromServer(filepath)
+                        Next
+                    End Using
             End Select
 
         Catch ex As Exception
@@ -171,34 +172,35 @@ Public Class clsCommon
                 Case "SSH_SFTP"
                     Dim pwMethod As New PasswordAuthenticationMethod(USER_NAME, HOST_PASSWORD)
                     Dim ci As New ConnectionInfo(HOST_NAME, SSH_PORT, USER_NAME, pwMethod)
-                    Dim sftp As New SftpClient(ci)
-                    sftp.Connect()
-                    Dim sftps As IEnumerable(Of SftpFile) = sftp.ListDirectory("/home/wpuser/www/workplan/DownLoader")
-                    For Each sftpFile As SftpFile In sftps
-                        If sftpFile.Name = "." OrElse sftpFile.Name = ".." Then Continue For
-                        Dim writer = IO.File.Create(DOWNLOADER_DIR & sftpFile.Name)
-                        sftp.DownloadFile(sftpFile.FullName, writer)
-                        writer.Close()
-                    Next
-                    sftp.Disconnect()
+                    Using sftp As New SftpClient(ci)
+                        sftp.Connect()
+                        Dim sftps As IEnumerable(Of SftpFile) = sftp.ListDirectory("/home/wpuser/www/workplan/DownLoader")
+                        For Each sftpFile As SftpFile In sftps
+                            If sftpFile.Name = "." OrElse sftpFile.Name = ".." Then Continue For
+                            Using writer = IO.File.Create(DOWNLOADER_DIR & sftpFile.Name)
+                                sftp.DownloadFile(sftpFile.FullName, writer)
+                            End Using
+                        Next
+                        sftp.Disconnect()
+                    End Using
 
                 Case "HTTP"
                     Dim url As String = "http://www.workplan-host.example/workplan/get_file.php"
                     Dim params As String = "type=getlistdirectory&name=/home/wpuser/www/workplan/DownLoader/*.*"
-                    Dim wc As New WebClient
-                    wc.Encoding = System.Text.Encoding.UTF8
-                    wc.Headers.Add("Content-Type", "application/x-www-form-urlencoded")
-                    Dim responseBytes As String = wc.UploadString(url, params)
-                    Dim files = responseBytes.Split(","c)
-                    For Each filepath In files
-                        If filepath = "" Then Continue For
-                        Dim pathes = filepath.Split("/"c)
-                        Dim wc2 As New WebClient
-                        filepath = pathes(pathes.Length - 1)
-                        wc2.DownloadFile("http://www.workplan-host.example/workplan/DownLoader/" & filepath, DOWNLOADER_DIR & filepath)
-                        wc2.Dispose()
-                    Next
-                    wc.Dispose()
+                    Using wc As New WebClient
+                        wc.Encoding = System.Text.Encoding.UTF8
+                        wc.Headers.Add("Content-Type", "application/x-www-form-urlencoded")
+                        Dim responseBytes As String = wc.UploadString(url, params)
+                        Dim files = responseBytes.Split(","c)
+                        For Each filepath In files
+                            If filepath = "" Then Continue For
+                            Dim pathes = filepath.Split("/"c)
+                            filepath = pathes(pathes.Length - 1)
+                            Using wc2 As New WebClient
+                                wc2.DownloadFile("http://www.workplan-host.example/workplan/DownLoader/" & filepath, DOWNLOADER_DIR & filepath)
+                            End Using
+                        Next
+                    End Using
 
             End Select
         Catch ex As Exception
