@@ -157,11 +157,11 @@ Public Class frmDownLoader
                 Case "HTTP"
                     Dim strPhpUrl As String = "http://www.workplan.example/workplan/get_file.php"
                     Dim strBody As String = "type=getfile&name=" & strFullPath
-                    Dim objWC As New WebClient
-                    objWC.Encoding = Encoding.UTF8
-                    objWC.Headers.Add("Content-Type", "application/x-www-form-urlencoded")
-                    strBuf = objWC.UploadString(strPhpUrl, strBody)
-                    objWC.Dispose()
+                    Using objWC As New WebClient
+                        objWC.Encoding = Encoding.UTF8
+                        objWC.Headers.Add("Content-Type", "application/x-www-form-urlencoded")
+                        strBuf = objWC.UploadString(strPhpUrl, strBody)
+                    End Using
             End Select
 
 
