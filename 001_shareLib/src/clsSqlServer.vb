@@ -409,6 +409,7 @@ Public Class clsSqlServer
                 ' accept table change 
                 ds_source.Tables(tbl.TableName).AcceptChanges()
             Catch ex As Exception
+                clsException.fnException(Application.ProductName, Me.GetType().Name & "." & System.Reflection.MethodInfo.GetCurrentMethod().Name, True, "")
                 Return False
             End Try
             Return True
@@ -473,6 +474,7 @@ Public Class clsSqlServer
             da_source.SelectCommand = New SqlCommand(strSQL, m_SqlCon, tran)
             da_source.MissingSchemaAction = MissingSchemaAction.AddWithKey
             da_source.Fill(tbl.DataSet, tbl.TableName & "TEMP")
+            If tbl.DataSet.Tables.Contains(tbl.TableName & "TEMP") Then tbl.DataSet.Tables.Remove(tbl.TableName & "TEMP")
 
             ' update data
             Dim cb As New SqlCommandBuilder(da_source)
@@ -481,6 +483,7 @@ Public Class clsSqlServer
                 ' accept table change 
                 tbl.AcceptChanges()
             Catch ex As Exception
+                clsException.fnException(Application.ProductName, Me.GetType().Name & "." & System.Reflection.MethodInfo.GetCurrentMethod().Name, True, "")
                 Return False
             End Try
             Return True
