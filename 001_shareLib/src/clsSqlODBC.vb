@@ -73,6 +73,7 @@ Public Class clsSqlODBC
             m_SqlCon = New OdbcConnection
             m_SqlCon.ConnectionString = exGetConnectionString(strConnKey)
             If m_SqlCon.ConnectionString = "" Then
+                m_SqlCon = Nothing
                 Return False
             End If
             m_SqlCon.Open()
@@ -81,9 +82,10 @@ Public Class clsSqlODBC
             If bException Then
                 clsException.fnException(Application.ProductName, Me.GetType.Name & "." & System.Reflection.MethodBase.GetCurrentMethod().Name)
             End If
+            m_SqlCon = Nothing
             Return False
         Finally
-            m_SqlCon.Close()
+            If m_SqlCon IsNot Nothing Then m_SqlCon.Close()
         End Try
     End Function
 
@@ -96,6 +98,7 @@ Public Class clsSqlODBC
             m_SqlCon = New OdbcConnection
             m_SqlCon.ConnectionString = strConnectionString
             If m_SqlCon.ConnectionString = "" Then
+                m_SqlCon = Nothing
                 Return False
             End If
             m_SqlCon.Open()
@@ -104,9 +107,10 @@ Public Class clsSqlODBC
             If bException Then
                 clsException.fnException(Application.ProductName, Me.GetType.Name & "." & System.Reflection.MethodBase.GetCurrentMethod().Name)
             End If
+            m_SqlCon = Nothing
             Return False
         Finally
-            m_SqlCon.Close()
+            If m_SqlCon IsNot Nothing Then m_SqlCon.Close()
         End Try
     End Function
     Public Function exDisconnection() As Boolean
