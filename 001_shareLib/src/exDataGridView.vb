@@ -735,6 +735,7 @@ Public Class exDataGridView
             Dim r As Rectangle = rect
             Dim br As SolidBrush = New SolidBrush(colLight)
             g.FillRectangle(br, rect)
+            br.Dispose()
 
             ' Height / 2 is a Double converted with banker's rounding: 21 gives 10, and 23 gives
             ' 12.
@@ -742,6 +743,7 @@ Public Class exDataGridView
             rect.Offset(0, rect.Height)
             br = New SolidBrush(colDark)
             g.FillRectangle(br, rect)
+            br.Dispose()
 
             g.DrawRectangle(pen, r.Left, r.Top, r.Width - 1, r.Height - 1)
 
@@ -760,73 +762,80 @@ Public Class exDataGridView
             If e.RowIndex = -1 Then
                 If Not exHeaderMenu Then Exit Sub
 
-                Dim sf As StringFormat = New StringFormat
-                Dim p As Point
-                Dim p2 As Point
-                sf.Alignment = StringAlignment.Near
-                sf.LineAlignment = StringAlignment.Center
-                ' The right 16 pixels of a column header hold the divider line and the arrow. The
-                ' image is centered vertically: cell height 23 and image height 16 put it at top +
-                ' 3.
-                p = New Point(e.CellBounds.Right - 16, e.CellBounds.Top + 1)
-                p2 = New Point(e.CellBounds.Right - 16, e.CellBounds.Bottom - 3)
+                Using sf As StringFormat = New StringFormat
+                    Dim p As Point
+                    Dim p2 As Point
+                    sf.Alignment = StringAlignment.Near
+                    sf.LineAlignment = StringAlignment.Center
+                    ' The right 16 pixels of a column header hold the divider line and the arrow. The
+                    ' image is centered vertically: cell height 23 and image height 16 put it at top +
+                    ' 3.
+                    p = New Point(e.CellBounds.Right - 16, e.CellBounds.Top + 1)
+                    p2 = New Point(e.CellBounds.Right - 16, e.CellBounds.Bottom - 3)
 
-                If e.ColumnIndex = -1 Then
-                    fnDrawHalfRect(e.Graphics, e.CellBounds, Color.FromArgb(255, 102, 107, 184), Color.FromArgb(255, 27, 35, 147), Pens.DarkBlue)
+                    If e.ColumnIndex = -1 Then
+                        fnDrawHalfRect(e.Graphics, e.CellBounds, Color.FromArgb(255, 102, 107, 184), Color.FromArgb(255, 27, 35, 147), Pens.DarkBlue)
 
-                    Using f As Font = New Font(Me.Font.FontFamily, 8)
-                        e.Graphics.DrawString(m_strMenu, f, Brushes.White, CType(e.CellBounds, RectangleF), sf)
-                    End Using
+                        Using f As Font = New Font(Me.Font.FontFamily, 8)
+                            e.Graphics.DrawString(m_strMenu, f, Brushes.White, CType(e.CellBounds, RectangleF), sf)
+                        End Using
 
-                Else
-                    If Not exColumnMenu Then Exit Sub
-
-
-                    'フィルタが掛かっているかを取得する
-                    Dim evtIsFiltering As clsDataGridIsFilterEvtArg = _
-                        New clsDataGridIsFilterEvtArg( _
-                        Me.Columns(e.ColumnIndex).DataPropertyName _
-                    )
-                    'フィルタがかかっているか返す
-                    RaiseEvent evIsFiltering(Me, evtIsFiltering)
-
-                    Dim rect As Rectangle = New Rectangle(e.CellBounds.Left, e.CellBounds.Top, e.CellBounds.Width - 16, e.CellBounds.Height)
-
-                    ' There are three looks, in priority order: menu open (orange, image 1),
-                    ' filtered (green with white text, image 2), and plain (default background,
-                    ' image 1).
-                    If m_ptHeaderMenu.X = e.ColumnIndex And m_ptHeaderMenu.Y = e.RowIndex Then
-                        fnDrawHalfRect(e.Graphics, e.CellBounds, Color.FromArgb(255, 255, 238, 207), Color.FromArgb(255, 255, 210, 129), Pens.Orange)
-                        e.Graphics.DrawString(CType(e.Value, String), Me.Font, New SolidBrush(Me.DefaultCellStyle.ForeColor), CType(rect, RectangleF), sf)
-                        e.Graphics.DrawLine(New Pen(SystemColors.ControlLight), p, p2)
-                        e.Graphics.DrawImage(Me.ImageList1.Images(1), p.X + 1, _
-                                             e.CellBounds.Top + (e.CellBounds.Height - Me.ImageList1.Images(1).Height) \ 2)
-
-                    ElseIf evtIsFiltering.exIsFiltering Then
-                        fnDrawHalfRect(e.Graphics, e.CellBounds, Color.FromArgb(255, 118, 186, 99), Color.FromArgb(255, 35, 146, 5), Pens.DarkGreen)
-                        e.Graphics.DrawString(CType(e.Value, String), Me.Font, New SolidBrush(Color.White), CType(rect, RectangleF), sf)
-
-                        e.Graphics.DrawLine(New Pen(Color.FromArgb(255, 204, 231, 197)), p, p2)
-                        e.Graphics.DrawImage(Me.ImageList1.Images(2), p.X + 1, _
-                                             e.CellBounds.Top + (e.CellBounds.Height - Me.ImageList1.Images(2).Height) \ 2)
                     Else
-                        ' ContentForeground is left out, so the base text and sort glyph are not
-                        ' drawn. The text is drawn instead in the narrowed rectangle.
-                        e.Paint(e.CellBounds, DataGridViewPaintParts.Background _
-                                Or DataGridViewPaintParts.Border _
-                                Or DataGridViewPaintParts.ContentBackground _
-                                Or DataGridViewPaintParts.ErrorIcon _
-                                Or DataGridViewPaintParts.Focus _
-                                Or DataGridViewPaintParts.SelectionBackground)
+                        If Not exColumnMenu Then Exit Sub
 
-                        e.Graphics.DrawString(CType(e.Value, String), Me.Font, New SolidBrush(Me.DefaultCellStyle.ForeColor), CType(rect, RectangleF), sf)
-                        e.Graphics.DrawLine(New Pen(SystemColors.ControlLight), p, p2)
-                        e.Graphics.DrawImage(Me.ImageList1.Images(1), p.X + 1, _
-                                             e.CellBounds.Top + (e.CellBounds.Height - Me.ImageList1.Images(1).Height) \ 2)
+
+                        'フィルタが掛かっているかを取得する
+                        Dim evtIsFiltering As clsDataGridIsFilterEvtArg = _
+                            New clsDataGridIsFilterEvtArg( _
+                            Me.Columns(e.ColumnIndex).DataPropertyName _
+                        )
+                        'フィルタがかかっているか返す
+                        RaiseEvent evIsFiltering(Me, evtIsFiltering)
+
+                        Dim rect As Rectangle = New Rectangle(e.CellBounds.Left, e.CellBounds.Top, e.CellBounds.Width - 16, e.CellBounds.Height)
+
+                        ' There are three looks, in priority order: menu open (orange, image 1),
+                        ' filtered (green with white text, image 2), and plain (default background,
+                        ' image 1).
+                        If m_ptHeaderMenu.X = e.ColumnIndex And m_ptHeaderMenu.Y = e.RowIndex Then
+                            fnDrawHalfRect(e.Graphics, e.CellBounds, Color.FromArgb(255, 255, 238, 207), Color.FromArgb(255, 255, 210, 129), Pens.Orange)
+                            Using br As New SolidBrush(Me.DefaultCellStyle.ForeColor)
+                                e.Graphics.DrawString(CType(e.Value, String), Me.Font, br, CType(rect, RectangleF), sf)
+                            End Using
+                            e.Graphics.DrawLine(SystemPens.ControlLight, p, p2)
+                            e.Graphics.DrawImage(Me.ImageList1.Images(1), p.X + 1, _
+                                                 e.CellBounds.Top + (e.CellBounds.Height - Me.ImageList1.Images(1).Height) \ 2)
+
+                        ElseIf evtIsFiltering.exIsFiltering Then
+                            fnDrawHalfRect(e.Graphics, e.CellBounds, Color.FromArgb(255, 118, 186, 99), Color.FromArgb(255, 35, 146, 5), Pens.DarkGreen)
+                            e.Graphics.DrawString(CType(e.Value, String), Me.Font, Brushes.White, CType(rect, RectangleF), sf)
+
+                            Using pen As New Pen(Color.FromArgb(255, 204, 231, 197))
+                                e.Graphics.DrawLine(pen, p, p2)
+                            End Using
+                            e.Graphics.DrawImage(Me.ImageList1.Images(2), p.X + 1, _
+                                                 e.CellBounds.Top + (e.CellBounds.Height - Me.ImageList1.Images(2).Height) \ 2)
+                        Else
+                            ' ContentForeground is left out, so the base text and sort glyph are not
+                            ' drawn. The text is drawn instead in the narrowed rectangle.
+                            e.Paint(e.CellBounds, DataGridViewPaintParts.Background _
+                                    Or DataGridViewPaintParts.Border _
+                                    Or DataGridViewPaintParts.ContentBackground _
+                                    Or DataGridViewPaintParts.ErrorIcon _
+                                    Or DataGridViewPaintParts.Focus _
+                                    Or DataGridViewPaintParts.SelectionBackground)
+
+                            Using br As New SolidBrush(Me.DefaultCellStyle.ForeColor)
+                                e.Graphics.DrawString(CType(e.Value, String), Me.Font, br, CType(rect, RectangleF), sf)
+                            End Using
+                            e.Graphics.DrawLine(SystemPens.ControlLight, p, p2)
+                            e.Graphics.DrawImage(Me.ImageList1.Images(1), p.X + 1, _
+                                                 e.CellBounds.Top + (e.CellBounds.Height - Me.ImageList1.Images(1).Height) \ 2)
+
+                        End If
 
                     End If
-
-                End If
+                End Using
                 e.Handled = True
                 Exit Sub
             End If
@@ -844,13 +853,16 @@ Public Class exDataGridView
                             ' Row numbers are position + 1, so index 0 shows 1. After sorting or
                             ' filtering they renumber by position.
                             e.Graphics.DrawString((e.RowIndex + 1).ToString, Me.Font, _
-                                                New SolidBrush(Color.FromKnownColor(KnownColor.HighlightText)), CType(e.CellBounds, RectangleF), sf)
+                                                SystemBrushes.HighlightText, CType(e.CellBounds, RectangleF), sf)
 
                         Else
-                            e.Graphics.DrawString((e.RowIndex + 1).ToString, Me.Font, _
-                                                New SolidBrush(Me.DefaultCellStyle.ForeColor), CType(e.CellBounds, RectangleF), sf)
+                            Using br As New SolidBrush(Me.DefaultCellStyle.ForeColor)
+                                e.Graphics.DrawString((e.RowIndex + 1).ToString, Me.Font, _
+                                                    br, CType(e.CellBounds, RectangleF), sf)
+                            End Using
 
                         End If
+                        sf.Dispose()
 
                         e.Handled = True
                     End If
@@ -976,6 +988,7 @@ Public Class exDataGridView
                     Exit For
                 End If
             Next
+            br.Dispose()
 
         Catch ex As Exception
             clsException.fnException(Application.ProductName, Me.GetType.BaseType.Name & "." & System.Reflection.MethodBase.GetCurrentMethod().Name, True, "")

@@ -512,6 +512,7 @@ Public Class frmMonthlyWork
                     If dt.Day = 1 And Not e.ColumnIndex = 0 Then
                         Dim borderPen As New Pen(Color.Black, 2)
                         e.Graphics.DrawLine(borderPen, e.CellBounds.Left, e.CellBounds.Top, e.CellBounds.Left, e.CellBounds.Bottom)
+                        borderPen.Dispose()
                     End If
 
                 End If
@@ -574,6 +575,7 @@ Public Class frmMonthlyWork
                         clsCommon.fnDrawString(e.Graphics, dr("position_name"), Color.Black, StringAlignment.Center, StringAlignment.Center, 0, rect, 9.0!, True)
 
                     End If
+                    rowBrush.Dispose()
                 Else
                     '//----------------------------------------------------------
                     '// 日付コラムのセル
@@ -639,6 +641,7 @@ Public Class frmMonthlyWork
                                 e.Graphics.DrawLine(borderPen, e.CellBounds.Right, e.CellBounds.Top, e.CellBounds.Right, e.CellBounds.Bottom)
                             End If
                         End If
+                        borderPen.Dispose()
                     End If
                 End If
             End If

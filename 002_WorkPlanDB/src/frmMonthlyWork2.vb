@@ -391,12 +391,13 @@ Public Class frmMonthlyWork2
                     If dt.Day = 1 And e.ColumnIndex <> 0 Then
                         Dim pen As New Pen(Color.Black, 2)
                         e.Graphics.DrawLine(pen, e.CellBounds.Left, e.CellBounds.Top, e.CellBounds.Left, e.CellBounds.Bottom)
+                        pen.Dispose()
                     End If
 
                 End If
             Else  '月日及び曜日以外の行
                 Dim row As DataRow = CType(dgv.Rows(e.RowIndex).DataBoundItem, DataRowView).Row
-                Dim brush As New SolidBrush(Color.Honeydew)
+                Dim brush As Brush = Brushes.Honeydew
                 Dim rc As Rectangle = e.CellBounds
 
                 If e.ColumnIndex = -1 Then  '行見出しを描画
@@ -583,6 +584,7 @@ Public Class frmMonthlyWork2
 
                     If strDateLast = dtLast.Day Then e.Graphics.DrawLine(pen, e.CellBounds.Right, e.CellBounds.Top, e.CellBounds.Right, e.CellBounds.Bottom)
                 End If
+                pen.Dispose()
 
             End If
 

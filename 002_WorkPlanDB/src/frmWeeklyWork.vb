@@ -516,6 +516,7 @@ Public Class frmWeeklyWork
                     Dim brush As New SolidBrush(dc.DefaultCellStyle.BackColor)
                     Dim rect As New Rectangle(intLeft, e.CellBounds.Top, intWidth, e.CellBounds.Height)
                     e.Graphics.FillRectangle(brush, rect)
+                    brush.Dispose()
 
                     e.Graphics.DrawRectangle(Pens.Black, rect)
                     clsCommon.fnDrawString(e.Graphics, dc.HeaderText, Color.Black, StringAlignment.Near, StringAlignment.Center, StringFormatFlags.DirectionVertical, rect, 9.0!, True)

@@ -289,6 +289,7 @@ Public Class frmYearPlan
 
                 Dim backBrush As SolidBrush = New SolidBrush(backColor)
                 e.Graphics.FillRectangle(backBrush, e.CellBounds)
+                backBrush.Dispose()
                 e.Graphics.DrawRectangle(Pens.LightGray, e.CellBounds)
                 clsCommon.fnDrawString(
                     e.Graphics,
