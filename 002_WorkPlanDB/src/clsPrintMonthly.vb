@@ -447,8 +447,8 @@ Public Class clsPrintMonthly
     ''' 勤務計画表作成
     ''' </summary>
     Private Sub fnCreateWorkPlan(dtFrom As System.DateTime, dtTo As System.DateTime)
-        ' Any exception here is swallowed, so fnPrint goes on to open the workbook with whatever
-        ' was written up to that point.
+        ' An exception is passed on to fnPrint, which returns its message instead of opening a
+        ' workbook with only what was written up to that point.
         Try
             '---------------------------------------------------------------
             ' データベースオブジェクト取得
@@ -591,7 +591,8 @@ Public Class clsPrintMonthly
             Loop
 
         Catch ex As Exception
-
+            '呼び出し元に通知する
+            Throw
         End Try
 
 
