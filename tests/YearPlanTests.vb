@@ -64,9 +64,10 @@ Public Class YearPlanTests
         Assert.False(dgv.BeginEdit(True))
     End Sub
 
-    '業務回数は配置ごと・午前午後ごとに、その配置の業務が入った人数を数え、列数を超えると赤くなる
+    '業務回数は配置ごと・午前午後ごとに、その配置の業務が入った人数を数え、列数を超えると赤くなる (業務のない配置は 0)
     <Fact>
     Public Sub WorkCounterCountsWorksOfPosition()
+        clsCommon.fnWriteDB("insert into m_position (hospital_id, sector_id, position_id, long_name, short_name, category_id, order_num) values ('t11', '001', '002', 'MRI', 'MR', '003', 2)")
         m_frm.fnSelectMenu("年間配置計画")
         Dim dt As DataTable = clsInterface.DBObject.exDataSet.Tables("d_year_plan")
         dt.Rows(0)("c4") = "Echo"
@@ -78,7 +79,7 @@ Public Class YearPlanTests
             Next
         Next
         Dim count As DataTable = clsInterface.DBObject.exDataSet.Tables("plan_count")
-        Assert.Equal({"2", "0", "0", "1"}, {count.Rows(0)("c4"), count.Rows(1)("c4"), count.Rows(0)("c5"), count.Rows(1)("c5")}.Select(Function(v) v.ToString))
+        Assert.Equal({"2", "0", "0", "1", "0"}, {count.Rows(0)("c4"), count.Rows(1)("c4"), count.Rows(0)("c5"), count.Rows(1)("c5"), count.Rows(2)("c4")}.Select(Function(v) v.ToString))
 
         Dim grid As DataGridView = fnMember(m_frm.m_frmWorkCounter, "dgvEditor")
         Dim bmp As New Bitmap(grid.Width, grid.Height)
@@ -87,6 +88,22 @@ Public Class YearPlanTests
         Assert.Equal(Color.Red.ToArgb, bmp.GetPixel(rc.X + 3, rc.Y + 3).ToArgb)
         rc = grid.GetCellDisplayRectangle(1, 1, False)
         Assert.NotEqual(Color.Red.ToArgb, bmp.GetPixel(rc.X + 3, rc.Y + 3).ToArgb)
+    End Sub
+
+    '業務の並びで配置が入れ替わるたびに見出しが入り、その分も業務選択の表に収まる
+    <Fact>
+    Public Sub SelectorHoldsWorksWhosePositionsAlternate()
+        Dim strSQL As String = "insert into m_position (hospital_id, sector_id, position_id, long_name, short_name, category_id, order_num) values ('t11', '001', '002', 'MRI', 'MR', '003', 2)"
+        For nWork As Integer = 3 To 10
+            strSQL &= String.Format(";insert into m_work (hospital_id, sector_id, work_id, work_name, cb_position_id, order_num) values ('t11', '001', '{0:000}', 'W{0}', '{1:000}', {0})", nWork, 2 - nWork Mod 2)
+        Next
+        clsCommon.fnWriteDB(strSQL)
+        '表があふれた時のエラー表示は閉じ、試験を止めない
+        Dim tmr As New Timer With {.Interval = 500, .Enabled = True}
+        AddHandler tmr.Tick, Sub() If Application.OpenForms(Application.OpenForms.Count - 1).Modal Then Application.OpenForms(Application.OpenForms.Count - 1).Close()
+        m_frm.fnSelectMenu("年間配置計画")
+        tmr.Dispose()
+        fnPick(m_frm, "W10")
     End Sub
 
     '画面を切り替えると配置が <メニュー>.config に保存され、戻ると元の配置に戻る
