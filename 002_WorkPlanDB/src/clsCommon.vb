@@ -651,10 +651,12 @@ Public Class clsCommon
             strSQL = fnRemoveComment(strSQL)
             Dim strSrc As String = String.Format("{0}{4}{1}{4}{2}{4}{3}", DB_HOST_NAME, USER_NAME, DB_PASSWORD, DEFAULT_DB, ";")
             Dim strParams As String = String.Format("type=save&conn_info={0}&sql={1}", WebUtility.UrlEncode(strSrc), WebUtility.UrlEncode(strSQL))
-            Dim wc As New WebClient
-            wc.Encoding = System.Text.Encoding.UTF8
-            wc.Headers.Add("Content-Type", "application/x-www-form-urlencoded")
-            Dim strResult = wc.UploadString(strUrl, strParams)
+            Dim strResult As String
+            Using wc As New WebClient
+                wc.Encoding = System.Text.Encoding.UTF8
+                wc.Headers.Add("Content-Type", "application/x-www-form-urlencoded")
+                strResult = wc.UploadString(strUrl, strParams)
+            End Using
             If strResult <> "true" Then
                 Return False
             End If

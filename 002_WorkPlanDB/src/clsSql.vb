@@ -11,12 +11,13 @@ Public Class clsSql : Inherits clsSqlODBC
         If clsCommon.PROTOCOL <> "HTTP" Then Return MyBase.exExecuteReader(strSQL, strTableName, sa, bClear)
         Try
             Dim strSrc As String = String.Format("{0};{1};{2};{3}", DB_HOST_NAME, USER_NAME, DB_PASSWORD, DEFAULT_DB)
-            Dim wc As New WebClient
-            wc.Encoding = System.Text.Encoding.UTF8
-            wc.Headers.Add("Content-Type", "application/x-www-form-urlencoded")
-            Dim json As JObject = JObject.Parse(wc.UploadString("http://www.workplan-host.example/workplan/get_file.php",
-                String.Format("type=read&conn_info={0}&sql={1}", WebUtility.UrlEncode(strSrc), WebUtility.UrlEncode(strSQL))))
-            wc.Dispose()
+            Dim json As JObject
+            Using wc As New WebClient
+                wc.Encoding = System.Text.Encoding.UTF8
+                wc.Headers.Add("Content-Type", "application/x-www-form-urlencoded")
+                json = JObject.Parse(wc.UploadString("http://www.workplan-host.example/workplan/get_file.php",
+                    String.Format("type=read&conn_info={0}&sql={1}", WebUtility.UrlEncode(strSrc), WebUtility.UrlEncode(strSQL))))
+            End Using
 
             '列は[列名, .NETの型名]、行は値の配列
             Dim tbl As New DataTable(strTableName)
