@@ -118,7 +118,7 @@ Public Class clsPrintCare
             ' This draws a top border just below the last staff row to close the table.
             address = $"A{row_num}:AN{row_num}"
             With m_excelObj.exOutputSheet.Range(address)
-                .Borders(Excel.Constants.xlTop).Color = Color.FromArgb(0, 0, 0)
+                .Borders(Excel.Constants.xlTop).Color = ColorTranslator.ToWin32(Color.FromArgb(0, 0, 0))
                 .Borders(Excel.Constants.xlTop).Weight = 2
                 .Borders(Excel.Constants.xlTop).LineStyle = Excel.XlLineStyle.xlContinuous
             End With

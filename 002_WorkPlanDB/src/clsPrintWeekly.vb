@@ -131,7 +131,7 @@ Public Class clsPrintWeekly
                                                                            Excel.XlPasteSpecialOperation.xlPasteSpecialOperationNone)
                     m_excelObj.exOutputSheet.Range(cellIndex).Value = pln.Item("long_name")
                     If CBool(ht.Item("カラー出力")) Then
-                        m_excelObj.exOutputSheet.Range(cellIndex).Interior.Color = Color.FromName(pln.Item("back_color"))
+                        m_excelObj.exOutputSheet.Range(cellIndex).Interior.Color = ColorTranslator.ToWin32(Color.FromName(pln.Item("back_color")))
                     End If
                     rowIndex += 1
                 Next i

@@ -111,7 +111,7 @@ Public Class clsPrintYear
             For Each position_row As DataRow In foundRows
                 addressStr = String.Format("A{0}:BZ{0}", iRowIndex)
                 With m_excelObj.exOutputSheet.Range(addressStr)
-                    .Borders(Microsoft.Office.Interop.Excel.Constants.xlTop).Color = Drawing.Color.FromArgb(0, 0, 0)
+                    .Borders(Microsoft.Office.Interop.Excel.Constants.xlTop).Color = ColorTranslator.ToWin32(Drawing.Color.FromArgb(0, 0, 0))
                     .Borders(Microsoft.Office.Interop.Excel.Constants.xlTop).Weight = Microsoft.Office.Interop.Excel.XlBorderWeight.xlThin
                     .Borders(Microsoft.Office.Interop.Excel.Constants.xlTop).LineStyle = Microsoft.Office.Interop.Excel.XlLineStyle.xlContinuous
                 End With

@@ -250,10 +250,10 @@ Public Class Interior
         m_rng = rng
     End Sub
 
-    ' A System.Drawing.Color or an Excel colour number (ColorTranslator.ToWin32).
+    ' An Excel colour number (ColorTranslator.ToWin32). As through COM, a System.Drawing.Color is refused.
     Public WriteOnly Property Color As Object
         Set(value As Object)
-            m_rng.Style.Fill.BackgroundColor = XLColor.FromColor(If(TypeOf value Is Color, value, ColorTranslator.FromWin32(value)))
+            m_rng.Style.Fill.BackgroundColor = XLColor.FromColor(ColorTranslator.FromWin32(value))
         End Set
     End Property
 End Class
@@ -317,9 +317,10 @@ Public Class Border
         End Set
     End Property
 
+    ' An Excel colour number, as Interior.Color.
     Public WriteOnly Property Color As Object
         Set(value As Object)
-            CallByName(m_border, m_edge & "BorderColor", CallType.Let, XLColor.FromColor(value))
+            CallByName(m_border, m_edge & "BorderColor", CallType.Let, XLColor.FromColor(ColorTranslator.FromWin32(value)))
         End Set
     End Property
 End Class
