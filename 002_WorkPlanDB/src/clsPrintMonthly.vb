@@ -293,7 +293,7 @@ Public Class clsPrintMonthly
                 '---------------------------------------------------------------
                 ' 早番
                 '---------------------------------------------------------------
-                Dim strFilterCond As String = $"plan_date = '{roopDate.ToString("yyyy/MM/dd")}' and am_pm = 1 and category_id <> '003' and staf_calc_target = 1"
+                Dim strFilterCond As String = $"plan_date = '{roopDate.ToString("yyyy/MM/dd")}' and am_pm = 1 and category_id <> '003' and staf_calc_target = True"
                 Dim targetCount As Integer = objSql.exDataSet.Tables("temp_data").Compute("count(plan_date)", strFilterCond)
 
                 strCellRange = $"{clsExcel.fnNum2Alphabet(columnNum)}5"
@@ -303,7 +303,7 @@ Public Class clsPrintMonthly
                 '---------------------------------------------------------------
                 ' 遅番
                 '---------------------------------------------------------------
-                strFilterCond = $"plan_date = '{roopDate.ToString("yyyy/MM/dd")}' and am_pm = 2 and category_id <> '003' and staf_calc_target = 1"
+                strFilterCond = $"plan_date = '{roopDate.ToString("yyyy/MM/dd")}' and am_pm = 2 and category_id <> '003' and staf_calc_target = True"
                 targetCount = objSql.exDataSet.Tables("temp_data").Compute("count(plan_date)", strFilterCond)
 
                 strCellRange = $"{clsExcel.fnNum2Alphabet(columnNum)}6"

@@ -188,7 +188,7 @@ Public Class frmMonthlyWork
 
             ' Counts enabled m_staf rows with a non-empty staf_id, for the label in the top-left
             ' cell.
-            m_nTotalStaf = DBObject.exDataSet.Tables("m_staf").Compute("count(long_name)", "staf_id <> '' and enabled = 1")
+            m_nTotalStaf = DBObject.exDataSet.Tables("m_staf").Compute("count(long_name)", "staf_id <> '' and enabled = True")
 
             strSQL = clsCommon.SQL_STRINGS("d_holiday.sql")
             strSQL = strSQL.Replace("@hospital_id", clsCommon.HOSPITAL_ID)
