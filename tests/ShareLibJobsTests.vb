@@ -32,9 +32,8 @@ Public Class ShareLibJobsTests
         Assert.Equal("edited", tbl.Rows(0)("msg_text"))
     End Sub
 
-    ' 接続情報ファイルの接続名(大文字小文字を問わない)で MariaDB に ODBC 接続し、表を読む
-    <Fact>
-    Public Sub SqlOdbcReadsTableThroughConnectionInfoFile()
+    ' 接続情報ファイルの接続名(大文字小文字を問わない)で MariaDB に ODBC 接続する
+    Private Function fnConnect() As clsSqlODBC
         Dim strFile As String = Path.GetTempFileName()
         Dim info As New clsConnectionInfo With {.ConnectionName = "workplan",
             .ConnectionString = String.Format("Driver={0};Server=127.0.0.1;UID=wpuser;PWD={1};DATABASE=wpuser_workplan",
@@ -45,8 +44,33 @@ Public Class ShareLibJobsTests
 
         Dim db As New clsSqlODBC(strFile)
         Assert.True(db.exConnection("WORKPLAN"))
+        Return db
+    End Function
+
+    <Fact>
+    Public Sub SqlOdbcReadsTableThroughConnectionInfoFile()
+        Dim db As clsSqlODBC = fnConnect()
         Assert.True(db.exExecuteReader("select * from m_category", "m_category"))
         Assert.Equal("日勤", db.exDataSet.Tables("m_category").Select("category_id = '001'")(0)("category_name"))
+        db.exDisconnection()
+    End Sub
+
+    ' 自動採番の行を足して保存し、同じ表をもう一度保存しても、行は1件のまま
+    <Fact>
+    Public Sub SqlOdbcUpdateStoresAddedRowOnce()
+        WorkPlanDB.clsCommon.PROTOCOL = "HTTP"
+        WorkPlanDB.clsCommon.fnWriteDB("create table if not exists t_lock (lock_key int primary key, user_id int);" &
+                                       "insert ignore into t_lock values (1, 0);" &
+                                       "create table if not exists t_update_test (id int auto_increment primary key, name varchar(10));" &
+                                       "delete from t_update_test")
+        Dim db As clsSqlODBC = fnConnect()
+        Assert.True(db.exExecuteReader("select * from t_update_test", "t_update_test", MissingSchemaAction.AddWithKey))
+        Dim tbl As DataTable = db.exDataSet.Tables("t_update_test")
+        tbl.Rows.Add(Nothing, "a")
+        Assert.True(db.exUpdate(tbl, 1))
+        Assert.True(db.exUpdate(tbl, 1))
+        Assert.True(db.exExecuteReader("select * from t_update_test", "t_update_test"))
+        Assert.Equal(1, tbl.Rows.Count)
         db.exDisconnection()
     End Sub
 End Class

@@ -363,6 +363,7 @@ Public Class clsSqlODBC
             Try
                 oda.Update(ds, tbl.TableName)
                 ds.Tables(tbl.TableName).AcceptChanges()
+                tbl.AcceptChanges()
             Catch ex As Exception
                 clsException.fnException(Application.ProductName, Me.GetType.Name & "." & System.Reflection.MethodBase.GetCurrentMethod().Name)
                 Return False

@@ -408,6 +408,7 @@ Public Class clsSqlServer
                 da_source.Update(ds_source, tbl.TableName)
                 ' accept table change 
                 ds_source.Tables(tbl.TableName).AcceptChanges()
+                tbl.AcceptChanges()
             Catch ex As Exception
                 clsException.fnException(Application.ProductName, Me.GetType().Name & "." & System.Reflection.MethodInfo.GetCurrentMethod().Name, True, "")
                 Return False
