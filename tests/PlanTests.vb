@@ -164,4 +164,19 @@ Public Class PlanTests
         Assert.Equal({"", "", "SA", "SU"}, {dgv.Rows(0).Cells(1).Value, dgv.Rows(1).Cells(1).Value, dgv.Rows(0).Cells(3).Value, dgv.Rows(1).Cells(3).Value}.Select(Function(v) v.ToString))
     End Sub
 
+    '月間A: 休日からの振替 (次も探す) は、同じ人が入った最初の日を一度だけ飛ばし、その次の空いた日に両半日とも入る
+    <Fact>
+    Public Sub MonthlySubstituteHolidaySkipsFirstDayHoldingName()
+        m_frm.fnSelectMenu("月間勤務計画A")
+        Dim dt As Date = Date.Parse(CType(fnMember(m_frm.m_frmMonthlyWork, "dgvEditor"), DataGridView).Columns(1).Name)
+        clsCommon.fnWriteDB(String.Format("insert into d_holiday values ('t10', '001', '{0:yyyy-MM-dd}')", dt))
+        m_frm.fnSelectMenu("ホーム")
+        m_frm.fnSelectMenu("月間勤務計画A")
+        Dim rows As DataRow() = clsInterface.DBObject.exDataSet.Tables("d_work_plan").Select("position_id = '002'", "am_pm")
+        rows(0)(dt.AddDays(1).ToString("yyyy/MM/dd")) = "SA"
+        Dim strDay As String = dt.AddDays(2).ToString("yyyy/MM/dd")
+        Assert.Equal(strDay, m_frm.m_frmMonthlyWork.fnSubstituteHoliday(dt, "002", "SA", 0, True))
+        Assert.Equal({"SA", "SA"}, {rows(0)(strDay), rows(1)(strDay)})
+    End Sub
+
 End Class

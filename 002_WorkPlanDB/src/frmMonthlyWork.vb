@@ -820,6 +820,7 @@ Public Class frmMonthlyWork
                             If bNext Then
                                 bNext = False      '  この処理は、２回目突入時に確実ブレイクすることで確実退出させる。
                                 dtWork = dtWork.AddDays(1)
+                                strKey = dtWork.ToString("yyyy/MM/dd")
                                 ' The Next step adds 1 back to i, so the same row is tried on the
                                 ' following day.
                                 i = i - 1
