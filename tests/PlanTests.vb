@@ -179,4 +179,21 @@ Public Class PlanTests
         Assert.Equal({"SA", "SA"}, {rows(0)(strDay), rows(1)(strDay)})
     End Sub
 
+    '月間B: 空の値に当たる配置がマスタにない部署でも、空の日のセルは描けてエラー表示が出ない
+    <Fact>
+    Public Sub MonthlyPlanBPaintsEmptyDayWithoutBlankPosition()
+        clsCommon.fnWriteDB("delete from m_position where hospital_id = 't10' and position_id = ''")
+        Dim nErrors As Integer = 0
+        Dim tmr As New Timer With {.Interval = 50, .Enabled = True}
+        AddHandler tmr.Tick, Sub()
+                                 Dim frm As Form = Application.OpenForms(Application.OpenForms.Count - 1)
+                                 '描くたびにエラー表示が出るので、最初の表示で画面を隠して描画を止める
+                                 If frm.Modal Then nErrors += 1 : frm.Close() : m_frm.Hide()
+                             End Sub
+        m_frm.fnSelectMenu("月間勤務計画B")
+        CType(fnMember(m_frm.m_frmMonthlyWork2, "dgvEditor"), DataGridView).Refresh()
+        tmr.Dispose()
+        Assert.Equal(0, nErrors)
+    End Sub
+
 End Class

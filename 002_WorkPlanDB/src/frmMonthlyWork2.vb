@@ -441,7 +441,7 @@ Public Class frmMonthlyWork2
 
                     ' A pm_auto position is drawn as one merged AM+PM cell, unless either half is
                     ' selected. The halves are then drawn separately so the selection shows.
-                    If rowsPosi(0).Item("pm_auto") Then
+                    If rowsPosi.Length > 0 AndAlso rowsPosi(0).Item("pm_auto") Then
                         Dim nOff As Integer = IIf(row.Item("am_pm") = 1, 1, -1)
                         If dgvEditor.Rows(e.RowIndex).Cells(e.ColumnIndex).Selected OrElse dgvEditor.Rows(e.RowIndex + nOff).Cells(e.ColumnIndex).Selected Then
                             fnDrawCell(rowsPosi, e, False)
