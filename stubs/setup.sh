@@ -1,8 +1,8 @@
 #!/bin/bash
 # Sets up this machine's stand-ins for WorkPlan's servers (run as root; safe to run again):
 # host names → 127.0.0.1, MariaDB (for MySQL) with the schema, PHP's built-in web server on
-# 127.0.0.1:80 with stubs/server/get_file.php, its folder $WPUSER_HOME (for /home/wpuser) with the
-# SQL texts and the built programs (run after the build),
+# 127.0.0.1:80 (and through TLS on 443) with stubs/server/get_file.php, its folder $WPUSER_HOME
+# (for /home/wpuser) with the SQL texts and the built programs (run after the build),
 # sshd on 127.0.0.1:22 with user wpuser, and the ODBC driver entry the backup run names.
 set -e
 ROOT=$(cd "$(dirname "$0")/.." && pwd)
@@ -30,6 +30,14 @@ cp "$ROOT"/002_WorkPlanDB/template/excel_template.xlsx "$WWW/template/"
 [ -f "$WPUSER_HOME/www/workplan/info.html" ] || echo '<html><body>お知らせ</body></html>' > "$WPUSER_HOME/www/workplan/info.html"
 listening 80 || (setsid php -S 127.0.0.1:80 -t "$WPUSER_HOME/www" "$ROOT/stubs/server/get_file.php" \
     >/var/tmp/php-server.log 2>&1 < /dev/null &)
+# the code reaches get_file.php and the program folders over https: socat holds TLS on 127.0.0.1:443 for
+# the PHP server, with a certificate made here once and trusted through the system store (Mono reads it)
+KEY=/etc/ssl/private/workplan-standin.key CRT=/usr/local/share/ca-certificates/workplan-standin.crt
+[ -f "$KEY" ] || { openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj /CN=workplan-standin -keyout "$KEY" \
+    -out "$CRT" -addext "subjectAltName=DNS:www.workplan-host.example,DNS:www.workplan.example" 2>/dev/null
+    update-ca-certificates >/dev/null 2>&1; }
+listening 443 || (setsid socat openssl-listen:443,bind=127.0.0.1,reuseaddr,fork,cert="$CRT",key="$KEY",verify=0 \
+    tcp:127.0.0.1:80 >/var/tmp/socat.log 2>&1 < /dev/null &)
 
 id wpuser >/dev/null 2>&1 || useradd -m wpuser
 echo 'wpuser:<SSH_PASSWORD>' | chpasswd
@@ -39,4 +47,4 @@ listening 22 || /usr/sbin/sshd -o ListenAddress=127.0.0.1 -o PasswordAuthenticat
 
 grep -q 'MySQL ODBC 8.0 ANSI Driver' /etc/odbcinst.ini 2>/dev/null || printf '[MySQL ODBC 8.0 ANSI Driver]\nDriver=%s\n' \
     "$(dpkg -L odbc-mariadb | grep 'libmaodbc.so$')" >> /etc/odbcinst.ini
-for i in 1 2 3 4 5 6 7 8 9 10; do listening 80 && break; sleep 0.5; done
+for i in 1 2 3 4 5 6 7 8 9 10; do listening 80 && listening 443 && break; sleep 0.5; done

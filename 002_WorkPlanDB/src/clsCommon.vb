@@ -114,7 +114,7 @@ Public Class clsCommon
                         sftp.Disconnect()
                     End Using
                 Case "HTTP"
-                    Dim url As String = "http://www.workplan-host.example/workplan/get_file.php"
+                    Dim url As String = "https://www.workplan-host.example/workplan/get_file.php"
                     Dim params As String = "type=getfile&name=" & strFullPath
                     Using wc As New WebClient
                         wc.Encoding = System.Text.Encoding.UTF8
@@ -147,7 +147,7 @@ Public Class clsCommon
                     End Using
 
                 Case "HTTP"
-                    Dim url As String = "http://www.workplan-host.example/workplan/get_file.php"
+                    Dim url As String = "https://www.workplan-host.example/workplan/get_file.php"
                     Dim params As String = "type=getlistdirectory&name=/home/wpuser/private/sql/*.sql"
                     Using wc As New WebClient
                         wc.Encoding = System.Text.Encoding.UTF8
@@ -185,7 +185,7 @@ Public Class clsCommon
                     End Using
 
                 Case "HTTP"
-                    Dim url As String = "http://www.workplan-host.example/workplan/get_file.php"
+                    Dim url As String = "https://www.workplan-host.example/workplan/get_file.php"
                     Dim params As String = "type=getlistdirectory&name=/home/wpuser/www/workplan/DownLoader/*.*"
                     Using wc As New WebClient
                         wc.Encoding = System.Text.Encoding.UTF8
@@ -197,7 +197,7 @@ Public Class clsCommon
                             Dim pathes = filepath.Split("/"c)
                             filepath = pathes(pathes.Length - 1)
                             Using wc2 As New WebClient
-                                wc2.DownloadFile("http://www.workplan-host.example/workplan/DownLoader/" & filepath, DOWNLOADER_DIR & filepath)
+                                wc2.DownloadFile("https://www.workplan-host.example/workplan/DownLoader/" & filepath, DOWNLOADER_DIR & filepath)
                             End Using
                         Next
                     End Using
@@ -646,7 +646,7 @@ Public Class clsCommon
         Dim dlgProgress As New dlgProgress
         Try
             Dim db = clsInterface.DBObject
-            Dim strUrl As String = "http://www.workplan-host.example/workplan/get_file.php"
+            Dim strUrl As String = "https://www.workplan-host.example/workplan/get_file.php"
 
             strSQL = fnRemoveComment(strSQL)
             Dim strSrc As String = String.Format("{0}{4}{1}{4}{2}{4}{3}", DB_HOST_NAME, USER_NAME, DB_PASSWORD, DEFAULT_DB, ";")

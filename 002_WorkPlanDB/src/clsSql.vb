@@ -15,7 +15,7 @@ Public Class clsSql : Inherits clsSqlODBC
             Using wc As New WebClient
                 wc.Encoding = System.Text.Encoding.UTF8
                 wc.Headers.Add("Content-Type", "application/x-www-form-urlencoded")
-                json = JObject.Parse(wc.UploadString("http://www.workplan-host.example/workplan/get_file.php",
+                json = JObject.Parse(wc.UploadString("https://www.workplan-host.example/workplan/get_file.php",
                     String.Format("type=read&conn_info={0}&sql={1}", WebUtility.UrlEncode(strSrc), WebUtility.UrlEncode(strSQL))))
             End Using
 

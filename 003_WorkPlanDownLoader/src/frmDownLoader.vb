@@ -84,8 +84,8 @@ Public Class frmDownLoader
                     End Using
 
                 Case "HTTP"
-                    Dim arrRemote As String() = {"http://www.workplan.example/workplan/bin/", "http://www.workplan.example/workplan/template/"}
-                    Dim strPhpUrl As String = "http://www.workplan.example/workplan/get_file.php"
+                    Dim arrRemote As String() = {"https://www.workplan.example/workplan/bin/", "https://www.workplan.example/workplan/template/"}
+                    Dim strPhpUrl As String = "https://www.workplan.example/workplan/get_file.php"
                     For i = 0 To 1
                         Dim arrFiles As String() = Nothing
                         Using objWC As New WebClient
@@ -155,7 +155,7 @@ Public Class frmDownLoader
                         sftpCLI.Disconnect()
                     End Using
                 Case "HTTP"
-                    Dim strPhpUrl As String = "http://www.workplan.example/workplan/get_file.php"
+                    Dim strPhpUrl As String = "https://www.workplan.example/workplan/get_file.php"
                     Dim strBody As String = "type=getfile&name=" & strFullPath
                     Using objWC As New WebClient
                         objWC.Encoding = Encoding.UTF8

@@ -1,5 +1,5 @@
 <?php
-// Stand-in for the WorkPlan web server's get_file.php (http://<host>/workplan/get_file.php),
+// Stand-in for the WorkPlan web server's get_file.php (https://<host>/workplan/get_file.php),
 // written from its callers (002 clsCommon/clsSql, 003 frmDownLoader). Also the router of
 // `php -S`: other requests are served as files from the web root (-t $WPUSER_HOME/www).
 // Server paths /home/wpuser/... map to the folder named by the environment variable WPUSER_HOME.
