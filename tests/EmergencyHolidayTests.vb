@@ -18,11 +18,14 @@ Public Class EmergencyHolidayTests
         m_frm.Close()
     End Sub
 
-    '当月の当番を入れて保存すると、開き直した画面と計画画面の fnGetEmergencyInfo がそれを読む
+    '当月の当番を入れて保存すると、開き直した画面と、その前に当月を読んでいた計画画面の fnGetEmergencyInfo がそれを読む
     <Fact>
     Public Sub DutiesAreSavedReadBackAndSeenByPlanScreens()
         clsCommon.fnWriteDB("insert into m_emergency values ('t09', '001', '001', '内科二次救急', '内科', 1), ('t09', '001', '002', '外科二次救急', '外科', 2)")
         Dim ds As DataSet = clsInterface.DBObject.exDataSet
+        Dim dtFirst As Date = Now.Date.AddDays(1 - Now.Day)
+        Dim ht As New Hashtable
+        clsCommon.fnGetEmergencyInfo(dtFirst, dtFirst.AddDays(9), ht)
         m_frm.fnSelectMenu("救急当番")
         ds.Tables("d_emergency").Rows(0)("day03") = True
         ds.Tables("d_emergency").Rows(1)("day10") = True
@@ -34,9 +37,6 @@ Public Class EmergencyHolidayTests
         Assert.Equal({True, False, False, True}, {dt.Rows(0)("day03"), dt.Rows(0)("day10"), dt.Rows(1)("day03"), dt.Rows(1)("day10")})
 
         clsInterface.DBObject.exExecuteReader(clsCommon.SQL_STRINGS("m_emergency.sql").ToString.Replace("@hospital_id", "t09").Replace("@sector_id", "001"), "m_emergency")
-        Dim dtFirst As Date = Now.Date.AddDays(1 - Now.Day)
-        clsCommon.fnCleanupTables(dtFirst.ToString("yyyyMM") & "_emergency")
-        Dim ht As New Hashtable
         clsCommon.fnGetEmergencyInfo(dtFirst, dtFirst.AddDays(9), ht)
         Assert.Equal({"", "[内科]" & vbCrLf, "[外科]" & vbCrLf}, {ht(dtFirst.ToString("yyyyMMdd")), ht(dtFirst.AddDays(2).ToString("yyyyMMdd")), ht(dtFirst.AddDays(9).ToString("yyyyMMdd"))})
     End Sub

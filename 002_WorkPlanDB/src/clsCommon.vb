@@ -211,9 +211,11 @@ Public Class clsCommon
     Public Shared Sub fnGetEmergencyInfo(ByVal dtFrom As Date, ByVal dtTo As Date, ByVal ht As Hashtable, Optional ByVal strMasterName As String = "m_emergency")
         Try
             Dim db = clsInterface.DBObject
+            ' 月ごとの表は呼ぶたびに読み直す (救急当番の保存を次の画面・印刷に映す)
+            Dim loaded As New HashSet(Of String)
             Do While dtFrom <= dtTo
                 Dim strTableName As String = dtFrom.ToString("yyyyMM") & "_emergency"
-                If Not db.exDataSet.Tables.Contains(strTableName) Then
+                If loaded.Add(strTableName) Then
                     Dim nDays = Date.DaysInMonth(dtFrom.ToString("yyyy/MM").Split("/"c)(0), dtFrom.ToString("yyyy/MM").Split("/"c)(1))
                     Dim strSQL As String = SQL_STRINGS("d_emergency2.sql")
                     strSQL = strSQL.Replace("@hospital_id", HOSPITAL_ID)
