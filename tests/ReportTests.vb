@@ -71,12 +71,14 @@ Public Class ReportTests
         Assert.Equal("年間業務計画表!山田", fnCell("2026年度　年間業務計画表.xlsx", "G6"))
     End Sub
 
-    '配慮参考表: 配慮対象の人員の行、当直の水曜の列に日付
+    '配慮参考表: 配慮対象の人員の行、当直の水曜の列に日付。午前と午後に入った当直も1回 (12月の回数 AK も1)
     <Fact>
     Public Sub CareHoldsDateOfNightShift()
+        clsCommon.fnWriteDB("insert into d_work_plan (hospital_id, sector_id, plan_date, day_of_week, am_pm, position_id, position_num, staf_name) values ('t12', '001', '2026-12-09', '水', 2, '002', 1, '山田')")
         Assert.Equal("", New clsPrintCare().fnPrint(fnArg("2026/12/01")))
         Assert.Equal("配慮参考表!山田", fnCell("2026年度　配慮参考表.xlsx", "A3"))
         Assert.Equal("配慮参考表!12/9", fnCell("2026年度　配慮参考表.xlsx", "D3"))
+        Assert.Equal("配慮参考表!1", fnCell("2026年度　配慮参考表.xlsx", "AK3"))
     End Sub
 
     '締め日の範囲は前月の締め日の翌日から当月の締め日まで

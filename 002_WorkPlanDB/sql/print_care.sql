@@ -1,1 +1,1 @@
-SELECT staf_name, plan_date, position_id, position_num, day_of_week FROM d_work_plan WHERE hospital_id = '@hospital_id' AND sector_id = '@sector_id' AND plan_date BETWEEN '@date_from' AND '@date_to' ORDER BY staf_name, plan_date
+SELECT DISTINCT staf_name, plan_date, position_id, position_num, day_of_week FROM d_work_plan WHERE hospital_id = '@hospital_id' AND sector_id = '@sector_id' AND plan_date BETWEEN '@date_from' AND '@date_to' ORDER BY staf_name, plan_date
