@@ -162,6 +162,14 @@ Public Class PlanTests
         dgv.Rows(0).Cells(3).Selected = True
         CType(fnMember(frm, "miPaste"), ToolStripMenuItem).PerformClick()
         Assert.Equal({"", "", "SA", "SU"}, {dgv.Rows(0).Cells(1).Value, dgv.Rows(1).Cells(1).Value, dgv.Rows(0).Cells(3).Value, dgv.Rows(1).Cells(3).Value}.Select(Function(v) v.ToString))
+
+        '表示の最終日に2日分を貼ると、隠れた翌週の列には入らない
+        Dim nLast As Integer = dgv.Columns.Cast(Of DataGridViewColumn).Last(Function(c) c.Visible).Index
+        Clipboard.SetText("SA" & vbTab & "SU")
+        dgv.ClearSelection()
+        dgv.Rows(0).Cells(nLast).Selected = True
+        CType(fnMember(frm, "miPaste"), ToolStripMenuItem).PerformClick()
+        Assert.Equal({"SA", ""}, {dgv.Rows(0).Cells(nLast).Value, dgv.Rows(0).Cells(nLast + 1).Value}.Select(Function(v) v.ToString))
     End Sub
 
     '月間A: 休日からの振替 (次も探す) は、同じ人が入った最初の日を一度だけ飛ばし、その次の空いた日に両半日とも入る

@@ -1214,7 +1214,7 @@ Public Class frmMonthlyWork
             Dim nRowIndex As Integer = dgvEditor.SelectedCells.Item(0).RowIndex
 
             ' CRLF, CR and LF (Mono's grid copy) split rows. Tab splits
-            ' columns. Cells past the last row or column are skipped.
+            ' columns. Cells past the last row or the last shown column are skipped.
             For Each clipboardRow As String In Clipboard.GetText.Replace(vbCrLf, vbLf).Replace(vbCr, vbLf).Split(vbLf)
                 '// 行数が足りなくなったらループを抜ける
                 If nRowIndex >= dgvEditor.RowCount Then
@@ -1224,7 +1224,7 @@ Public Class frmMonthlyWork
                 Dim nLoopColum As Integer = dgvEditor.SelectedCells.Item(0).ColumnIndex
                 For Each clipboardColumn As String In clipboardRow.Split(vbTab)
                     '// 列数が足りなくなったらループを抜ける
-                    If nLoopColum >= dgvEditor.ColumnCount Then
+                    If nLoopColum >= dgvEditor.ColumnCount OrElse Not dgvEditor.Columns(nLoopColum).Visible Then
                         Exit For
                     End If
 

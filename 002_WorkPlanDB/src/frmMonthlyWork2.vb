@@ -1101,7 +1101,7 @@ Public Class frmMonthlyWork2
                 Dim nColIndex As Integer = dgvEditor.SelectedCells(0).ColumnIndex
 
                 For Each colData As String In rowData.Split(vbTab)
-                    If nColIndex >= dgvEditor.ColumnCount Then Exit For
+                    If nColIndex >= dgvEditor.ColumnCount OrElse Not dgvEditor.Columns(nColIndex).Visible Then Exit For
                     dgvEditor.Rows(nRowIndex).Cells(nColIndex).Value = colData
                     dgvEditor.InvalidateColumn(nColIndex)
                     nColIndex += 1
